@@ -595,5 +595,158 @@ ErrorHandler:
         Return "Error during save: Please retry."
     End Function
 
+    ''' <summary>
+    ''' Returns the stored display row (the 16-ft flag and the display name), or an empty table with
+    ''' both columns when there is none or no connection.
+    ''' </summary>
+    Public Function UnitOfMeasureUserDefinedDisplayRead() As DataTable
+        Dim dt As New DataTable
+        Dim dr As DataRow
+        Dim r As SQLiteDataReader
+
+        dt.Columns.Add("SixteenFt", Type.GetType("System.Int32"))
+        dt.Columns.Add("DisplayName", Type.GetType("System.String"))
+
+        If EstablishConnection() Then
+            oCmd.Connection = oConn
+            oCmd.CommandText = "select SixteenFt, DisplayName from UnitOfMeasureUserDefinedDisplay"
+            r = oCmd.ExecuteReader
+            While r.Read
+                dr = dt.NewRow
+                dr.Item("SixteenFt") = r.Item("SixteenFt")
+                dr.Item("DisplayName") = r.Item("DisplayName")
+                dt.Rows.Add(dr)
+            End While
+            r.Close()
+        End If
+        Return dt
+    End Function
+
+    ''' <summary>
+    ''' Replaces the stored display rows with the rows of the given table. Returns "" on success.
+    ''' </summary>
+    Public Function UnitOfMeasureUserDefinedDisplaySave(ByVal dtDisplay As DataTable) As String
+        On Error GoTo ErrorHandler
+        Dim dr As DataRow
+        Dim sError As String
+
+        sError = UnitOfMeasureUserDefinedDisplayDelete()
+        If Len(sError) <= 0 Then
+            oCmd.Connection = oConn
+            oCmd.CommandText = "insert into UnitOfMeasureUserDefinedDisplay (SixteenFt, DisplayName) values (@SixteenFt, @DisplayName)"
+            For Each dr In dtDisplay.Rows
+                oCmd.Parameters.Clear()
+                oCmd.Parameters.AddWithValue("@SixteenFt", dr.Item("SixteenFt"))
+                oCmd.Parameters.AddWithValue("@DisplayName", dr.Item("DisplayName"))
+                oCmd.ExecuteNonQuery()
+            Next dr
+        End If
+        Return sError
+ErrorHandler:
+        Return "Internal Error (" & Err.Erl & "): " & Err.Description
+    End Function
+
+    ''' <summary>
+    ''' Returns the practices (PracticeID first, then Practice), an empty table when there is no
+    ''' connection.
+    ''' </summary>
+    Public Function PracticesRead() As DataTable
+        Dim dt As New DataTable
+        Dim dr As DataRow
+        Dim r As SQLiteDataReader
+
+        dt.Columns.Add("PracticeID", Type.GetType("System.Int32"))
+        dt.Columns.Add("Practice", Type.GetType("System.String"))
+
+        If EstablishConnection() Then
+            oCmd.Connection = oConn
+            oCmd.CommandText = "select PracticeID, Practice from Practices order by Practice"
+            r = oCmd.ExecuteReader
+            While r.Read
+                dr = dt.NewRow
+                dr.Item("PracticeID") = r.Item("PracticeID")
+                dr.Item("Practice") = r.Item("Practice")
+                dt.Rows.Add(dr)
+            End While
+            r.Close()
+        End If
+        Return dt
+    End Function
+
+    ''' <summary>
+    ''' Returns the ID of the named practice, 0 when there is none.
+    ''' </summary>
+    Public Function PracticesReadByPractice(ByVal sPractice As String) As Integer
+        On Error GoTo ErrorHandler
+        PracticesReadByPractice = 0
+        If EstablishConnection() Then
+            oCmd.Connection = oConn
+            oCmd.CommandText = "select PracticeID from Practices where Practice = @Practice"
+            oCmd.Parameters.Clear()
+            oCmd.Parameters.AddWithValue("@Practice", Trim(sPractice))
+            Dim oID As Object = oCmd.ExecuteScalar
+            If IsNumeric(oID) Then PracticesReadByPractice = CInt(oID)
+        End If
+ErrorHandler:
+    End Function
+
+    ''' <summary>
+    ''' Returns the name of the practice with this ID, "" for 0 or an unknown ID.
+    ''' </summary>
+    Public Function PracticesReadByPracticeID(ByVal iPracticeID As Integer) As String
+        On Error GoTo ErrorHandler
+        PracticesReadByPracticeID = ""
+        If EstablishConnection() Then
+            oCmd.Connection = oConn
+            oCmd.CommandText = "select Practice from Practices where PracticeID = @PracticeID"
+            oCmd.Parameters.Clear()
+            oCmd.Parameters.AddWithValue("@PracticeID", iPracticeID)
+            Dim oPractice As Object = oCmd.ExecuteScalar
+            If Not IsNothing(oPractice) AndAlso Not IsDBNull(oPractice) Then PracticesReadByPracticeID = oPractice
+        End If
+ErrorHandler:
+    End Function
+
+    ''' <summary>
+    ''' PracticeID 0 inserts a new practice (the database gives the ID), any other ID updates that
+    ''' practice. Returns "" on success.
+    ''' </summary>
+    Public Function PracticesSave(ByVal drPractices As DataRow) As String
+        On Error GoTo ErrorHandler
+        If Not EstablishConnection() Then
+            Return "Error during save: Connection could not be established"
+        End If
+        oCmd.Connection = oConn
+        oCmd.Parameters.Clear()
+        If drPractices.Item("PracticeID") = 0 Then
+            oCmd.CommandText = "insert into Practices (Practice) values (@Practice)"
+        Else
+            oCmd.CommandText = "update Practices set Practice = @Practice where PracticeID = @PracticeID"
+            oCmd.Parameters.AddWithValue("@PracticeID", drPractices.Item("PracticeID"))
+        End If
+        oCmd.Parameters.AddWithValue("@Practice", drPractices.Item("Practice"))
+        oCmd.ExecuteNonQuery()
+        Return ""
+ErrorHandler:
+        Return "Error during save: Please retry."
+    End Function
+
+    ''' <summary>
+    ''' Deletes the practice with this ID. Returns "" on success.
+    ''' </summary>
+    Public Function PracticesDelete(ByVal iPracticeID As Integer) As String
+        On Error GoTo ErrorHandler
+        If Not EstablishConnection() Then
+            Return "Error during save: Connection could not be established"
+        End If
+        oCmd.Connection = oConn
+        oCmd.CommandText = "delete from Practices where PracticeID = @PracticeID"
+        oCmd.Parameters.Clear()
+        oCmd.Parameters.AddWithValue("@PracticeID", iPracticeID)
+        oCmd.ExecuteNonQuery()
+        Return ""
+ErrorHandler:
+        Return "Error during save: Please retry."
+    End Function
 
 End Class

@@ -609,5 +609,137 @@ ErrorHandler:
         ' This keeps the current selection to compare against on the next change.
         dtLOSelectPrev = dtLOSelect
     End Sub
+    Private Sub InitialLoads()
+        ' Nothing is selected at the start: every selection holds the 1/1/1900 marker, and the tree
+        ' rows start from their first position.
+        dtLOSelect = dtInitial
+        dtPropSelect = dtInitial
+        dtStandSelect = dtInitial
+        dtPlotSelect = dtInitial
+        dtTreeSelect = dtInitial
+        iRow = iInitRow
+        iYLoc = iInitYLoc
+        iTabIndex = iInitTabIndex
+    End Sub
+    Private Sub HomeReset()
+        ' The Home tab offers the Screens menu and none of the record items.
+        itmScreens.Visible = True
+        itmSave.Visible = False
+        itmCancel.Visible = False
+        itmDelete.Visible = False
+        itmReset.Visible = False
+        bChange = False
+    End Sub
+    ''' <summary>
+    ''' Shows the dialog this form holds. A dialog that was closed has been disposed, so a new one
+    ''' takes its place.
+    ''' </summary>
+    Private Sub CallForm(Of T As {Form, New})(ByRef frmDialog As T)
+        If frmDialog Is Nothing OrElse frmDialog.IsDisposed Then frmDialog = New T
+        frmDialog.Show()
+        frmDialog.BringToFront()
+    End Sub
+    Private Sub CallSpeciesForm()
+        CallForm(frmSpecies)
+    End Sub
+    Private Sub CallStatesForm()
+        CallForm(frmStates)
+    End Sub
+    Private Sub CallTreeClassesForm()
+        CallForm(frmTreeClasses)
+    End Sub
+    Private Sub CallUnitOfMeasureForm()
+        CallForm(frmUnitOfMeasure)
+    End Sub
+    Private Sub CallCopyingForm()
+        CallForm(frmCopying)
+    End Sub
+    Private Sub itmScrnSpecies_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnSpecies.Click
+        CallSpeciesForm()
+    End Sub
+    Private Sub itmScrnStates_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnStates.Click
+        CallStatesForm()
+    End Sub
+    Private Sub itmScrnTreeClasses_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnTreeClasses.Click
+        CallTreeClassesForm()
+    End Sub
+    Private Sub itmScrnUnitOfMeasure_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnUnitOfMeasure.Click
+        CallUnitOfMeasureForm()
+    End Sub
+    Private Sub itmScrnExportData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnExportData.Click
+        CallCopyingForm()
+    End Sub
+    Private Sub pctSurveyor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctSurveyor.Click, itmScrnSurveyor.Click
+        CallForm(frmSurveyor)
+    End Sub
+    Private Sub pctPractices_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctPractices.Click, itmScrnPractices.Click
+        CallForm(frmPractices)
+    End Sub
+    Private Sub pctPrisms_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctPrisms.Click, itmScrnPrisms.Click
+        CallForm(frmPrisms)
+    End Sub
+    Private Sub pctSlopes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctSlopes.Click, itmScrnSlopes.Click
+        CallForm(frmSlopes)
+    End Sub
+    Private Sub pctLicensing_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctLicensing.Click, itmScrnLicensing.Click
+        CallForm(frmLicensing)
+    End Sub
+    Private Sub pctSynchronize_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctSynchronize.Click, itmScrnSynchronize.Click
+        CallForm(frmSynchronize)
+    End Sub
+    Private Sub pctLandOwners_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctLandOwners.Click, itmScrnLandOwners.Click
+        If itmScrnLandOwners.Enabled Then tabMain.SelectedIndex = 1
+    End Sub
+    Private Sub pctProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctProperties.Click, itmScrnProperties.Click
+        If itmScrnProperties.Enabled Then tabMain.SelectedIndex = 2
+    End Sub
+    Private Sub itmScrnStands_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnStands.Click
+        If itmScrnStands.Enabled Then tabMain.SelectedIndex = 3
+    End Sub
+    Private Sub itmScrnPlots_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnPlots.Click
+        If itmScrnPlots.Enabled Then tabMain.SelectedIndex = 4
+    End Sub
+    Private Sub itmScrnTrees_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnTrees.Click
+        If itmScrnTrees.Enabled Then tabMain.SelectedIndex = 5
+    End Sub
+    ''' <summary>
+    ''' Auto-completes a ComboBox from its list: the first item that starts with the text up to the
+    ''' cursor, ignoring case, replaces the text. Text that matches nothing loses the character just
+    ''' typed, unless bKeepUnmatched is set for a free-entry field.
+    ''' </summary>
+    Private Sub cmbTextChanged(ByVal sender As Object, Optional ByVal bKeepUnmatched As Boolean = False)
+        Dim bFound As Boolean
+        Dim cmb As ComboBox = DirectCast(sender, ComboBox)
+        Dim iCnt As Integer
+        Dim sText As String = cmb.Text
+        Dim iSelst As Integer = cmb.SelectionStart
+
+        If iSelst = 0 Then Exit Sub
+        bFound = False
+        For iCnt = 0 To cmb.Items.Count - 1
+            If UCase(Mid(cmb.Items(iCnt), 1, iSelst)) = UCase(Mid(sText, 1, iSelst)) Then
+                cmb.Text = cmb.Items(iCnt)
+                cmb.SelectionStart = iSelst
+                bFound = True
+                Exit For
+            End If
+        Next
+        If Not bFound And Not bKeepUnmatched Then
+            cmb.Text = Mid(sText, 1, iSelst - 1) & Mid(sText, iSelst + 1)
+            cmb.SelectionStart = iSelst - 1
+        End If
+    End Sub
+    Private Sub cmbTextChangedSimple(ByVal sender As Object)
+        cmbTextChanged(sender, True)
+    End Sub
+    ''' <summary>
+    ''' Backspace at the start selects the first item. Enter in a tree row's combo moves on to the
+    ''' next field, as the tree text boxes do.
+    ''' </summary>
+    Private Sub cmbKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Dim cmb As ComboBox = DirectCast(sender, ComboBox)
+        If Asc(e.KeyChar) = 8 And cmb.SelectionStart <= 1 Then cmb.SelectedIndex = 0
+        If Asc(e.KeyChar) = 13 And cmb.Parent Is pnlTrees Then ProcessEnter(pnlTrees.Controls.IndexOf(cmb))
+    End Sub
 
 End Class

@@ -408,4 +408,111 @@ Partial Public Class frmMain
         frmBrowser.Navigate("http://www.vendorsite.example", True)
         frmBrowser.Show()
     End Sub
+
+    ''' <summary>
+    ''' Saves the record of the open tab. A failed save shows its message; a good one clears the
+    ''' change flag and resets the tab, so its grid shows the saved record.
+    ''' </summary>
+    Private Sub itmSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmSave.Click
+        Dim sError As String = ""
+        Select Case tabMain.SelectedIndex
+            Case 1
+                ' LandOwnersSave answers with the saved owner's Created text, which selects it.
+                sError = LandOwnerSaveRtn()
+                If IsDate(sError) Then
+                    dtLOSelect = CDate(sError)
+                    sError = ""
+                End If
+            Case 2
+                sError = PropertySaveRtn()
+            Case 3
+                sError = StandSaveRtn()
+            Case 4
+                sError = PlotSaveRtn()
+            Case 5
+                If Not TreesSaveRtn() Then Exit Sub
+        End Select
+        If Len(sError) > 0 Then
+            MsgBox(sError, MsgBoxStyle.Critical, "Change Notification")
+            Exit Sub
+        End If
+        bChange = False
+        itmReset_Click(sender, e)
+    End Sub
+
+    Private Sub itmCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmCancel.Click
+        Select Case tabMain.SelectedIndex
+            Case 1
+                LandOwnerInitial()
+            Case 2
+                PropertyInitial()
+            Case 3
+                StandInitial()
+            Case 4
+                PlotInitial()
+        End Select
+    End Sub
+
+    Private Sub itmDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmDelete.Click
+        Select Case tabMain.SelectedIndex
+            Case 1
+                LandOwnerDelete()
+            Case 2
+                PropertyDelete()
+            Case 3
+                StandDelete()
+            Case 4
+                PlotDelete()
+        End Select
+    End Sub
+
+    Private Sub itmReset_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmReset.Click
+        Select Case tabMain.SelectedIndex
+            Case 1
+                LandOwnersReset()
+            Case 2
+                PropertiesReset()
+            Case 3
+                StandsReset()
+            Case 4
+                PlotsReset()
+            Case 5
+                TreesReset()
+        End Select
+    End Sub
+
+    Private Sub itmEULA_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmEULA.Click
+        CallForm(frmEULA)
+    End Sub
+
+    Private Sub itmAbout_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmAbout.Click
+        CallForm(frmAbout)
+    End Sub
+
+    Private Sub itmContact_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmContact.Click
+        Dim browser As New System.Windows.Forms.WebBrowser
+        browser.Navigate("http://www.vendor.example/ContactUs.aspx", True)
+        browser.Show()
+    End Sub
+
+    ''' <summary>
+    ''' The title follows the unit of measure, which the Units of Measure dialog may have changed.
+    ''' </summary>
+    Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        Me.Text = oIO.UnitOfMeasureTitle()
+    End Sub
+
+    Private Sub itmExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmExit.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The splash form that opened this window is only hidden, so closing the main window ends
+    ''' the program.
+    ''' </summary>
+    Private Sub frmMain_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+        oIO.CloseConnection()
+        End
+    End Sub
+
 End Class
