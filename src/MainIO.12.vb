@@ -165,8 +165,8 @@ Partial Public Class MainIO
                             ", '" & EscapeSql(oProperty.Township) & "'" & _
                             ", '" & EscapeSql(oProperty.County) & "'" & _
                             ", '" & EscapeSql(oProperty.LandOwner) & "'" & _
-                            ",' " & EscapeSql(oProperty.Created) & "'" & _
-                            ",' " & EscapeSql(oProperty.LastUpdate) & "'" & _
+                            ", '" & EscapeSql(oProperty.Created) & "'" & _
+                            ", '" & EscapeSql(oProperty.LastUpdate) & "'" & _
                             ", '" & EscapeSql(oProperty.Range) & "'" & _
                             ", '" & EscapeSql(oProperty.State) & "'" & _
                             ", " & Trim(Str(j)) & ")")

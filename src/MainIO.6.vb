@@ -440,7 +440,7 @@ PROC_ERR:
                                 ' falls back to the species value, and then to 78.
                                 iTaperFactor = oRowTree("TaperFactor")
                             Else
-                                oRowsArr = (oTSpec.Select("SpeciesCode = '" & oRowTree("SpeciesCode") & "'"))
+                                oRowsArr = (oTSpec.Select("Code = '" & oRowTree("SpeciesCode") & "'"))
                                 If oRowsArr.Length = 0 Then
                                     iTaperFactor = 78
                                 ElseIf IsNumeric(oRowsArr(0)("TaperFactor")) Then

@@ -245,7 +245,7 @@ VolumeCalcExit:
 
         '   If found, set the length divisor - 8ft if TRUE, 6ft if FALSE
 210:    If dtLength16Ft.Rows.Count > 0 Then
-            bLength16Ft = dtLength16Ft.Rows(0).Item("16ft")
+            bLength16Ft = dtLength16Ft.Rows(0).Item("SixteenFt")
         End If
 
 220:    If Not EstablishConnection() Then

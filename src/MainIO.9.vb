@@ -216,7 +216,7 @@ CheckError:
                     ' Timber goes through SqlValue, so it keeps its numeric or boolean form and
                     ' stays NULL when missing. The other columns are written as quoted text.
                     oRemoteSQL.Add(j, "insert into Properties (Description,Section,Township,County,LandOwner,Created,LastUpdate,Range,State,Timber) " & _
-                                 "values ('" & SqlText(oLocalRS("Description")) & "', '" & SqlText(oLocalRS("Section")) & "', '" & SqlText(oLocalRS("Township")) & "', '" & SqlText(oLocalRS("County")) & "', '" & SqlText(oLocalRS("LandOwner")) & "',' " & SqlText(oLocalRS("Created")) & "',' " & SqlText(oLocalRS("LastUpdate")) & "', '" & SqlText(oLocalRS("Range")) & "', '" & SqlText(oLocalRS("State")) & "', " & SqlValue(oLocalRS("Timber")) & ")")
+                                 "values ('" & SqlText(oLocalRS("Description")) & "', '" & SqlText(oLocalRS("Section")) & "', '" & SqlText(oLocalRS("Township")) & "', '" & SqlText(oLocalRS("County")) & "', '" & SqlText(oLocalRS("LandOwner")) & "', '" & SqlText(oLocalRS("Created")) & "', '" & SqlText(oLocalRS("LastUpdate")) & "', '" & SqlText(oLocalRS("Range")) & "', '" & SqlText(oLocalRS("State")) & "', " & SqlValue(oLocalRS("Timber")) & ")")
                     j = j + 1
                     iSyncCount = iSyncCount + 1
                 Else

@@ -558,7 +558,9 @@ NoInstance:
     End Sub
     ' called when the insert button is clicked.  this shifts all rows down one 
     ' (copies data from current row to the row below)
-    Private Sub btnInsert_Click(sender As Object, e As System.EventArgs) Handles btnInsert.Click
+    ' AddInsertColumn hooks this to each row's button; a Handles clause would hook the newest button a
+    ' second time, so Insert on the last row would add two rows.
+    Private Sub btnInsert_Click(sender As Object, e As System.EventArgs)
         Dim iMyRow As Integer
         Dim iIndex As Integer
         Dim iPlace As Integer

@@ -132,8 +132,8 @@ Public Class frmTreeClassSplit
         Dim cmb As Windows.Forms.ComboBox
         Dim lbl As Windows.Forms.Label
 
-        ' A split with no ';' is not parsed. This covers an empty string and a single
-        ' "class:percent" pair. The default even shares are sent straight to the parent instead.
+        ' A split with no ';', such as an empty string, is not parsed. The default even shares are
+        ' sent straight to the parent instead.
         If InStr(sPassedSplit, ";") = 0 Then
             Call SaveRtn()
             Exit Sub
@@ -313,7 +313,8 @@ Public Class frmTreeClassSplit
 
 210:
         If Len(sIn) > 0 Then
-            sIn = Mid(sIn, 1, Len(sIn) - 1)
+            ' A single class keeps its ";" ("X:100;"), so it is still read as a split.
+            If InStr(sIn, ";") < Len(sIn) Then sIn = Mid(sIn, 1, Len(sIn) - 1)
 220:
             frmParent.SetTreeClassSplit(iSplitIndex, sIn)
         End If
