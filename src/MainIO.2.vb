@@ -124,6 +124,7 @@ Partial Public Class MainIO
             '330:
             If curRead.HasRows Then
                 sErrorMsg = "Error during save: Code has already been used"
+                curRead.Close()
                 GoTo exit_function
             End If
         End If

@@ -407,10 +407,10 @@ PROC_ERR:
                     Next
 
                     '   ======================== Get the loop from the SVB Script simplified  12-10-03
-250:                If iNoOfPlots > 1 And oRowStand("StandingTree") And Not oRowProp("Timber") Then
+250:                If iNoOfPlots > 0 And oRowStand("StandingTree") And Not oRowProp("Timber") Then
                         ' This is the average number of trees per plot, for example 45 trees over
-                        ' 4 plots gives 11.25. Otherwise it is 1 for single-plot, non-standing or
-                        ' timber stands.
+                        ' 4 plots gives 11.25, and 5 trees on a single plot give 5. Otherwise it
+                        ' is 1 for non-standing or timber stands.
                         dATree = iTotalTrees / iNoOfPlots
                     Else
                         dATree = 1

@@ -31,7 +31,7 @@ Public Class frmUnitOfMeasure
         Next
 
         chkMetric.ThreeState = False
-        If drUnitOfMeasure("Metric") = 1 Then
+        If drUnitOfMeasure("Metric") Then
             chkMetric.Checked = True
         Else
             chkMetric.Checked = False

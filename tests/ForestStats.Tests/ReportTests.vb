@@ -1,0 +1,132 @@
+Public Class ReportTests
+    Inherits TestDb
+
+    Private ReadOnly oIO As New MainIO
+
+    ''' <summary>
+    ''' Saves a land owner, a property, a stand and a plot through MainIO the way frmMain's save
+    ''' routines build their rows, then the plot's trees (species, DBH, length, class, quantity), and
+    ''' stores the selection as Reporting does. A timber property gets its stand and plot from
+    ''' PropertiesTimberCreated. A normal stand is one plot cruised with a BAF 10 prism on 12 acres.
+    ''' </summary>
+    Friend Shared Sub SaveInventory(oIO As MainIO, bTimber As Boolean, ParamArray oTrees()() As Object)
+        ' Records are keyed by their save time to the second, so each inventory starts on a new one.
+        Threading.Thread.Sleep(1000 - Now.Millisecond)
+        Dim drOwner As DataRow = oIO.LandOwnersRead().NewRow
+        drOwner("Name") = "Ann Birch" : drOwner("AddressLine1") = "1 Mill Road" : drOwner("AddressLine2") = ""
+        drOwner("City") = "Salem" : drOwner("State") = "IN" : drOwner("PostalCode") = "47167"
+        drOwner("Phone") = "555-0100" : drOwner("EMailAddress") = "" : drOwner("Created") = #1/1/1900#
+        Dim dtOwner As Date = CDate(oIO.LandOwnersSave(drOwner))
+
+        Dim drProp As DataRow = oIO.PropertiesRead(dtOwner).NewRow
+        drProp("Description") = "Home forty" : drProp("State") = "IN" : drProp("County") = "Washington"
+        drProp("Township") = "2N" : drProp("Range") = "4E" : drProp("Section") = "12"
+        drProp("LandOwner") = dtOwner : drProp("Created") = #1/1/1900# : drProp("LastUpdate") = Now
+        drProp("Timber") = bTimber
+        Assert.Equal("", oIO.PropertiesSave(drProp))
+        If bTimber Then Assert.True(oIO.PropertiesTimberCreated(drProp("LastUpdate")))
+        Dim dtProp As Date = oIO.PropertiesRead(dtOwner).Rows(0)("Created")
+
+        If Not bTimber Then
+            Dim drStand As DataRow = oIO.StandsRead(dtProp).NewRow
+            drStand("Name") = "North" : drStand("Description") = "Upland hardwoods" : drStand("Acreage") = 12
+            drStand("ReadingDate") = Today : drStand("PrismFactor") = 10 : drStand("Slope") = 0 : drStand("GPS") = ""
+            drStand("Property") = dtProp : drStand("StandingTree") = True : drStand("PracticeID") = 0
+            drStand("PracticeYear") = "" : drStand("Created") = #1/1/1900# : drStand("LastUpdate") = Now
+            Assert.Equal("", oIO.StandsSave(drStand))
+            Dim drPlot As DataRow = oIO.PlotsRead(#1/1/1900#).NewRow
+            drPlot("Notes") = "Plot 1" : drPlot("Stand") = oIO.StandsRead(dtProp).Rows(0)("Created")
+            drPlot("Created") = #1/1/1900# : drPlot("LastUpdate") = Now
+            Assert.Equal("", oIO.PlotsSave(drPlot))
+        End If
+        Dim dtStand As Date = oIO.StandsRead(dtProp).Rows(0)("Created")
+        Dim dtPlot As Date = oIO.PlotsRead(dtStand).Rows(0)("Created")
+
+        Dim dtTrees As DataTable = oIO.TreesRead(dtPlot)
+        For Each oTree As Object() In oTrees
+            Dim drTree As DataRow = dtTrees.NewRow
+            drTree("SpeciesCode") = oTree(0) : drTree("DBH") = oTree(1) : drTree("Length") = oTree(2)
+            drTree("ClassID") = oTree(3) : drTree("Quantity") = oTree(4) : drTree("TenYear") = ""
+            dtTrees.Rows.Add(drTree)
+        Next
+        Assert.Equal("", oIO.TreesSave(dtPlot, dtTrees))
+        Assert.Equal("", oIO.CurrentSelectionSave(dtOwner, dtProp, dtStand, dtPlot, #1/1/1900#))
+    End Sub
+
+    ''' <summary>Loads a report as Retrieve Report does and gives the rows the viewer shows.</summary>
+    Private Function ShowReport(sName As String) As DataTable
+        Using vwrReport As New CrystalDecisions.Windows.Forms.CrystalReportViewer
+            vwrReport.ReportSource = oIO.ReportSelect(sName)
+            vwrReport.RefreshReport()
+            Return vwrReport.Rows
+        End Using
+    End Function
+
+    Private Shared Function Row(dtRows As DataTable, sColumn As String, sValue As String) As DataRow
+        Return dtRows.Rows.Cast(Of DataRow).Single(Function(drRow) CStr(drRow(sColumn)) = sValue)
+    End Function
+
+    <Fact>
+    Public Sub BoardFeetBySpeciesShowsTheTreesCalcVolumesOfTheSelectedPropertyOnly()
+        SaveInventory(oIO, False, {"BC", 20, 40, "3", 1})
+        SaveInventory(oIO, False, {"WO", 16, 32, "1", 2}, {"WO", 13, 24, "2", 1}, {"RM", 12, 16, "1", 1})
+        Assert.True(oIO.ReportExtract())
+
+        Dim dtRows As DataTable = ShowReport("Board Feet By Species")
+
+        Assert.Equal({"Red Maple", "White Oak"}, dtRows.Rows.Cast(Of DataRow).Select(Function(drRow) CStr(drRow("Species"))))
+        Dim dWhiteOak As Double = Scalar("select sum(c.Volume * t.Quantity * c.Weighted) from TreesCalc c " &
+            "join Trees t on t.Created = c.Created and t.TreeID = c.TreeID where t.SpeciesCode = 'WO'")
+        Assert.True(dWhiteOak > 0)
+        Assert.Equal(Math.Round(dWhiteOak, 1), Row(dtRows, "Species", "White Oak")("Board Feet per Acre"))
+        Assert.Equal(Math.Round(dWhiteOak * 12), Row(dtRows, "Species", "White Oak")("Board Feet"))
+    End Sub
+
+    ''' <summary>
+    ''' Each tree a BAF 10 prism tallies stands for 10 sq ft of basal area per acre, shared over the
+    ''' stand's plots, so one plot with five tallied trees gives 50.
+    ''' </summary>
+    <Fact>
+    Public Sub BasalAreaOfAOnePlotStandIsThePrismFactorPerTalliedTree()
+        SaveInventory(oIO, False, {"WO", 16, 32, "1", 2}, {"WO", 13, 24, "2", 1}, {"RM", 12, 16, "1", 2})
+        Assert.True(oIO.ReportExtract())
+
+        Dim dtRows As DataTable = ShowReport("BasalArea by Species")
+
+        Assert.Equal(30.0, CDbl(Row(dtRows, "Species", "White Oak")("Basal Area per Acre")), 1)
+        Assert.Equal(20.0, CDbl(Row(dtRows, "Species", "Red Maple")("Basal Area per Acre")), 1)
+    End Sub
+
+    <Fact>
+    Public Sub TheNineReportsAndTheTimberReportAreListedAndEachShowsRows()
+        SaveInventory(oIO, False, {"WO", 16, 32, "1", 2}, {"RM", 12, 16, "2", 1})
+        Assert.True(oIO.ReportExtract())
+
+        Dim sNames As String() = oIO.ReportList().Keys.Cast(Of String).ToArray()
+
+        Assert.Equal({"BasalArea by Species", "BasalArea by Species with Class", "Board Feet by 2-inch Diameter by Species with Class",
+                      "Board Feet by 2-inch Diameter Class", "Board Feet By Species", "Board Feet by Species within Class",
+                      "Comprehensive", "Data Dump", "Search by Location", "Timber_Volume_By_Class"}.OrderBy(Function(s) s, StringComparer.Ordinal),
+                     sNames.OrderBy(Function(s) s, StringComparer.Ordinal))
+        For Each sName As String In sNames.Where(Function(s) InStr(s, "timber", CompareMethod.Text) = 0)
+            Assert.True(ShowReport(sName).Rows.Count > 0, sName)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TimberReportShowsTheSplitVolumesByClass()
+        SaveInventory(oIO, True, {"WO", 16, 32, "V:60;S:40", 2}, {"RO", 18, 32, "V:100;", 1})
+        Assert.True(oIO.ReportExtract())
+
+        Dim dtRows As DataTable = ShowReport("Timber_Volume_By_Class")
+
+        Assert.Equal(3L, Scalar("select count(*) from TreesCalcTimber where Volume > 0"))
+        Assert.Equal(Scalar("select round(sum(x.Volume * t.Quantity), 2) from TreesCalcTimber x " &
+            "join Trees t on t.Created = x.Created and t.TreeID = x.TreeID where x.ClassID = 'V'"),
+            Row(dtRows, "Class", "Veneer log")("Board Feet"))
+        Assert.Equal(Scalar("select round(sum(x.Volume * t.Quantity), 2) from TreesCalcTimber x " &
+            "join Trees t on t.Created = x.Created and t.TreeID = x.TreeID where x.ClassID = 'S'"),
+            Row(dtRows, "Class", "Sawlog")("Board Feet"))
+    End Sub
+
+End Class
