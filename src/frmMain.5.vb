@@ -636,8 +636,13 @@ ErrorHandler:
     ''' </summary>
     Private Sub CallForm(Of T As {Form, New})(ByRef frmDialog As T)
         If frmDialog Is Nothing OrElse frmDialog.IsDisposed Then frmDialog = New T
-        frmDialog.Show()
-        frmDialog.BringToFront()
+        Try
+            frmDialog.Show()
+            frmDialog.BringToFront()
+        Catch ex As NullReferenceException When frmDialog.IsDisposed
+            ' A dialog that closes itself while it loads (Export or Sync with no folder chosen) has
+            ' no window left to show, which Mono reports this way.
+        End Try
     End Sub
     Private Sub CallSpeciesForm()
         CallForm(frmSpecies)
