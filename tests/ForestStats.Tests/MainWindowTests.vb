@@ -1,0 +1,100 @@
+''' <summary>
+''' The main window as a user drives it, once the EULA is accepted: the record menu on the land
+''' owners tab, and the tree rows of a plot with Insert, Remove, Save and the timber class split.
+''' </summary>
+Public Class MainWindowTests
+    Inherits TestDb
+
+    Private ReadOnly oIO As New MainIO
+    Private ReadOnly frmWindow As frmMain
+
+    Public Sub New()
+        Assert.True(IsDate(oIO.EULAAccept()))
+        frmWindow = New frmMain
+        frmWindow.Show()
+    End Sub
+
+    Private Sub SetField(sName As String, oValue As Object)
+        GetType(frmMain).GetField(sName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frmWindow, oValue)
+    End Sub
+
+    ''' <summary>Opens the trees tab on the one plot of the saved inventory.</summary>
+    Private Sub OpenTreesTab(bTimber As Boolean)
+        ReportTests.SaveInventory(oIO, bTimber)
+        frmWindow.chkPropTimber.Checked = bTimber
+        SetField("bChange", False)
+        SetField("dtPlotSelect", CDate(Scalar("select Created from Plots")))
+        frmWindow.itmScrnTrees.Enabled = True
+        frmWindow.tabMain.SelectedIndex = 5
+    End Sub
+
+    Private Function TreeRows() As Control.ControlCollection
+        Return frmWindow.pnlTrees.Controls
+    End Function
+
+    <Fact>
+    Public Sub SaveOnTheLandOwnersTabStoresTheOwnerAndSelectsIt()
+        frmWindow.tabMain.SelectedIndex = 1
+        frmWindow.txtLOName.Text = "Ann Birch"
+        frmWindow.txtLOAddr1.Text = "1 Mill Road"
+        frmWindow.txtLOCity.Text = "Salem"
+        frmWindow.cmbLOStates.SelectedItem = "IN"
+        frmWindow.txtLOPostalCode.Text = "47167"
+        frmWindow.txtLOPhone.Text = "5550100"
+
+        frmWindow.itmSave.PerformClick()
+
+        Assert.Equal("Ann Birch", oIO.LandOwnersRead().Rows(0)("Name"))
+        Assert.Equal(Scalar("select Created from LandOwners"), frmWindow.txtLOCreated.Text)
+        Assert.True(frmWindow.itmScrnProperties.Enabled)
+        Assert.True(frmWindow.itmDelete.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub InsertAndRemoveMoveOneRowAndTheTypedTreeIsSaved()
+        OpenTreesTab(False)
+        Assert.Equal(9, TreeRows().Count)
+        CType(TreeRows()(1), ComboBox).Text = "RO"
+        TreeRows()(2).Text = "16"
+        TreeRows()(3).Text = "32"
+        TreeRows()(5).Text = "2"
+
+        CType(TreeRows()(0), Button).PerformClick()
+        Assert.Equal(18, TreeRows().Count)
+        Assert.Equal("", TreeRows()(2).Text)
+        Assert.Equal("16", TreeRows()(11).Text)
+
+        CType(TreeRows()(7), Button).PerformClick()
+        Assert.Equal(9, TreeRows().Count)
+        Assert.Equal("16", TreeRows()(2).Text)
+
+        Assert.True(CallPrivate(frmWindow, "TreesSaveRtn"))
+        Dim drTree As DataRow = oIO.TreesRead(CDate(Scalar("select Created from Plots"))).Rows(0)
+        Assert.Equal({"RO", "16", "32", "2"}, {drTree("SpeciesCode"), drTree("DBH"), drTree("Length"), drTree("Quantity")}.Select(Function(o) CStr(o)))
+    End Sub
+
+    <Fact>
+    Public Sub ASplitIntoOneClassIsReadAsThatClassForTheWholeVolume()
+        OpenTreesTab(True)
+        TreeRows()(2).Text = "16"
+        TreeRows()(3).Text = "32"
+        ' Choosing Split opens the dialog as LoadTreeClassSplit does; it is opened here directly,
+        ' since with no window manager there is no active form for it to put on top.
+        SetField("bTreePopulate", True)
+        CType(TreeRows()(4), ComboBox).SelectedItem = "Split"
+        SetField("bTreePopulate", False)
+        Dim frmSplit As New frmTreeClassSplit With {.iSplitIndex = 8, .sPassedSplit = "", .frmParent = frmWindow}
+        frmSplit.Show()
+        For iClass As Integer = 0 To 2
+            CType(frmSplit.Controls(iClass * 2 + 1), ComboBox).SelectedIndex = If(iClass = 0, 100, 0)
+        Next
+
+        frmSplit.itmSave.PerformClick()
+
+        Assert.Equal("P:100;", TreeRows()(8).Text)
+        Assert.True(CallPrivate(frmWindow, "TreesSaveRtn"))
+        Assert.True(oIO.ReportExtract())
+        Assert.True(CDbl(Scalar("select Volume from TreesCalcTimber where ClassID = 'P' and Split = 100")) > 0)
+    End Sub
+
+End Class
