@@ -36,6 +36,7 @@ Partial Public Class MainIO
                     sqlLocalInsertCtr = sqlLocalInsertCtr + 1
                     iCount += 1
                 Else
+                    oReader2.Read()
 240:                If CDate(oReader2!LastUpdate) < CDate(oReader!LastUpdate) Then
                         ' Local is newer, so this update goes to the remote side. Created is
                         ' passed last because it fills @p12 in the where clause.
@@ -119,6 +120,7 @@ bye:    MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
                     sqlLocalInsertCtr = sqlLocalInsertCtr + 1
                     iCount += 1
                 Else
+                    oreader2.Read()
 230:                If CDate(oreader2!LastUpdate) < CDate(oReader!LastUpdate) Then
                         sqlLocalInsert.Add(sqlLocalInsertCtr, QueuedStatement("Update Plots set Notes = @p0, Stand = @p1, LastUpdate = @p2 where Created = @p3", oReader!Notes & "", oReader!Stand & "", oReader!LastUpdate & "", oReader!Created & ""))
                         sqlLocalInsertCtr = sqlLocalInsertCtr + 1

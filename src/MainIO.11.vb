@@ -40,6 +40,7 @@ Partial Public Class MainIO
                     lCount += 1
                     iRows += 1
                 Else
+                    LocalReader.Read()
 240:                If CDate(LocalReader("LastUpdate")) < CDate(RemoteReader("LastUpdate")) Then
                         UpdateList.Add(lCount, TreeCommand(oRemoteConn, TreeUpdateSql, RemoteReader))
                         lCount += 1

@@ -414,7 +414,7 @@ ErrHandler:
 120:        If Not EstablishConnection() Then Return New SortedList
             If Not EstablishRemoteConnection(sLocation) Then Return New SortedList
             'Check version numbers
-130:        If Not SyncCheckVersion() Then Return New SortedList
+130:        If Not SyncCheckVersion() Then CloseRemoteConnection() : Return New SortedList
 
             'begin with LandOwners
 200:        iReturn.Add("LandOwner", SyncLandOwner())
@@ -428,7 +428,7 @@ ErrHandler:
 240:        iReturn.Add("Tree", SyncTree())
             'Close connections
 300:        CloseConnection()
-            ' The connections are only closed here on the success path.
+            ' The local connection is only closed here on the success path.
             CloseRemoteConnection()
 
 999:        Return iReturn

@@ -80,6 +80,7 @@ Partial Public Class MainIO
                     j = j + 1
                     iSyncCount = iSyncCount + 1
                 Else
+                    oRemoteRS.Read()
 240:
                     ' CDate parses with the current culture. A LastUpdate it cannot read raises an
                     ' error and ends the sync with -1.
@@ -220,6 +221,7 @@ CheckError:
                     j = j + 1
                     iSyncCount = iSyncCount + 1
                 Else
+                    oRemoteRS.Read()
 240:
                     If CDate(oRemoteRS("LastUpdate")) < CDate(oLocalRS("LastUpdate")) Then
                         oRemoteSQL.Add(j, "Update Properties set " & _

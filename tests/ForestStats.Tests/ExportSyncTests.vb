@@ -1,0 +1,210 @@
+Imports System.Data.SQLite
+
+''' <summary>
+''' Export (frmCopying: MainIO.Exporting and ExportToCSV) and Synchronize (frmSynchronize: FolderCheck,
+''' then MainIO.Synchronize for a ForestStats.db or MainIO.ImportXML for a ForestStats.xml). Both
+''' dialogs end every run of their menu item in a MsgBox, so the tests call MainIO as those items do.
+''' </summary>
+Public Class ExportSyncTests
+    Inherits TestDb
+
+    Private ReadOnly oIO As New MainIO
+
+    ''' <summary>
+    ''' Enters an owner, property, stand, plot and three trees in the current folder's database through
+    ''' MainIO's save routines, building each row from the matching Read as frmMain's *SaveRtn do.
+    ''' </summary>
+    Private Sub EnterRecords()
+        Dim dtOwners As DataTable = oIO.LandOwnersRead()
+        Dim drOwner As DataRow = dtOwners.NewRow
+        drOwner("Name") = "Ann O'Hara" : drOwner("AddressLine1") = "1 Oak Rd" : drOwner("AddressLine2") = ""
+        drOwner("City") = "Ames" : drOwner("State") = "IA" : drOwner("PostalCode") = "50010"
+        drOwner("Phone") = "555-0100" : drOwner("EMailAddress") = "ann@example.com"
+        drOwner("Created") = #1/1/1900# : drOwner("LastUpdate") = Now
+        dtOwners.Rows.Add(drOwner)
+        Assert.True(IsDate(oIO.LandOwnersSave(drOwner)))
+        Dim dtOwner As Date = CDate(oIO.LandOwnersRead().Rows(0)("Created"))
+
+        Dim dtProperties As DataTable = oIO.PropertiesRead(dtOwner)
+        Dim drProperty As DataRow = dtProperties.NewRow
+        drProperty("Description") = "North forty" : drProperty("Section") = "12" : drProperty("County") = "Story"
+        drProperty("Township") = "83N" : drProperty("Range") = "24W" : drProperty("State") = "IA" : drProperty("Timber") = False
+        drProperty("LandOwner") = dtOwner : drProperty("Created") = #1/1/1900# : drProperty("LastUpdate") = Now
+        dtProperties.Rows.Add(drProperty)
+        Assert.Equal("", oIO.PropertiesSave(drProperty))
+        Dim dtProperty As Date = CDate(oIO.PropertiesRead(dtOwner).Rows(0)("Created"))
+
+        Dim dtStands As DataTable = oIO.StandsRead(dtProperty)
+        Dim drStand As DataRow = dtStands.NewRow
+        drStand("Name") = "Ridge" : drStand("Description") = "Oak ridge" : drStand("GPS") = "42.0,-93.6"
+        drStand("Acreage") = 12D : drStand("ReadingDate") = #5/1/2024# : drStand("PrismFactor") = 10 : drStand("Slope") = 5
+        drStand("StandingTree") = True : drStand("PracticeID") = 0 : drStand("PracticeYear") = ""
+        drStand("Property") = dtProperty : drStand("Created") = #1/1/1900# : drStand("LastUpdate") = Now
+        dtStands.Rows.Add(drStand)
+        Assert.Equal("", oIO.StandsSave(drStand))
+        Dim dtStand As Date = CDate(oIO.StandsRead(dtProperty).Rows(0)("Created"))
+
+        Dim dtPlots As DataTable = oIO.PlotsRead(dtStand)
+        Dim drPlot As DataRow = dtPlots.NewRow
+        drPlot("Notes") = "Plot 1" : drPlot("Stand") = dtStand : drPlot("Created") = #1/1/1900# : drPlot("LastUpdate") = Now
+        dtPlots.Rows.Add(drPlot)
+        Assert.Equal("", oIO.PlotsSave(drPlot))
+        Dim dtPlot As Date = CDate(oIO.PlotsRead(dtStand).Rows(0)("Created"))
+
+        Dim dtTrees As DataTable = oIO.TreesRead(dtPlot)
+        For Each oTree As Object() In {New Object() {"WO", 14, 32, "1"}, New Object() {"RO", 18, 48, "2"}, New Object() {"SM", 11, 16, "S"}}
+            Dim drTree As DataRow = dtTrees.NewRow
+            drTree("SpeciesCode") = oTree(0) : drTree("DBH") = oTree(1) : drTree("Length") = oTree(2)
+            drTree("ClassID") = oTree(3) : drTree("Quantity") = 1 : drTree("TenYear") = ""
+            dtTrees.Rows.Add(drTree)
+        Next
+        Assert.Equal("", oIO.TreesSave(dtPlot, dtTrees))
+    End Sub
+
+    ''' <summary>Every row of the five levels in a folder's database, one sorted line per row.</summary>
+    Private Shared Function Records(sFolderOf As String) As String
+        Dim lstRows As New List(Of String)
+        Using oConn As New SQLiteConnection("URI=file:" & Path.Combine(sFolderOf, "ForestStats.db"))
+            oConn.Open()
+            For Each sTable As String In {"LandOwners", "Properties", "Stands", "Plots", "Trees"}
+                Using oCmd As New SQLiteCommand("select * from " & sTable, oConn)
+                    Using r As SQLiteDataReader = oCmd.ExecuteReader()
+                        While r.Read()
+                            lstRows.Add(sTable & ": " & String.Join(" | ", Enumerable.Range(0, r.FieldCount).Select(Function(k) r(k).ToString())))
+                        End While
+                    End Using
+                End Using
+            Next
+        End Using
+        lstRows.Sort()
+        Return String.Join(vbLf, lstRows)
+    End Function
+
+    ''' <summary>Another folder with a fresh database, kept in the test's folder so it goes with it.</summary>
+    Private Function OtherFolder(sName As String) As String
+        Dim sOther As String = Path.Combine(sFolder, sName)
+        Directory.Move(NewDatabaseFolder(), sOther)
+        Return sOther
+    End Function
+
+    ''' <summary>The counts frmSynchronize shows, in its order.</summary>
+    Private Shared Function Counts(sl As SortedList) As String
+        Return String.Join(",", {"LandOwner", "Property", "Stand", "Plot", "Tree"}.Select(Function(k) CStr(sl(k))))
+    End Function
+
+    ''' <summary>The file frmSynchronize.FolderCheck picks in a folder, as itmSynchronize then uses it.</summary>
+    Private Shared Function PickedFile(sChosen As String) As String
+        Dim frm As New frmSynchronize
+        frm.txtLocation.Text = sChosen
+        Assert.True(CBool(CallPrivate(frm, "FolderCheck")))
+        Return frm.txtLocation.Text
+    End Function
+
+    ''' <summary>
+    ''' Runs a call of the program, closing any message box it shows (each failed step shows one, which
+    ''' would block the run), and fails the test with that message.
+    ''' </summary>
+    Private Shared Function NoMessage(Of T)(fCall As Func(Of T)) As T
+        Dim lstShown As New List(Of String)
+        Using tmrClose As New Timer With {.Interval = 100}
+            AddHandler tmrClose.Tick, Sub()
+                                          For Each frmBox As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                              lstShown.Add(frmBox.Text & ": " & CStr(frmBox.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(frmBox)))
+                                              frmBox.Close()
+                                          Next
+                                      End Sub
+            tmrClose.Start()
+            Dim oResult As T = fCall()
+            Assert.Empty(lstShown)
+            Return oResult
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ExportWritesEachFileAndTheXmlImportsIntoAFreshDatabase()
+        EnterRecords()
+        ' The folder as frmCopying's txtLocation holds it, without a trailing separator.
+        Assert.True(NoMessage(Function() oIO.Exporting(sFolder)))
+        Assert.True(NoMessage(Function() oIO.ExportToCSV(sFolder, True)))
+        Assert.True(NoMessage(Function() oIO.ExportToCSV(sFolder, False)))
+        Dim aCsv() As String = File.ReadAllLines(Path.Combine(sFolder, "ForestStats.csv"))
+        Dim aTxt() As String = File.ReadAllLines(Path.Combine(sFolder, "ForestStats.txt"))
+        Assert.Equal(4, aCsv.Length)
+        Assert.StartsWith("""Ann O'Hara"",""1 Oak Rd"",", aCsv(1))
+        Assert.Contains(",""Plot 1"",", aCsv(1))
+        ' Tab-separated, one line per tree with all 43 columns; column 34 is the species.
+        Assert.Equal(4, aTxt.Length)
+        Assert.Equal({"RO", "SM", "WO"}, aTxt.Skip(1).Select(Function(s) s.Split(ControlChars.Tab)(34)).OrderBy(Function(s) s))
+        Assert.All(aTxt.Skip(1), Sub(s) Assert.Equal(43, s.Split(ControlChars.Tab).Length))
+
+        ' A folder holding only the exported ForestStats.xml, synchronized into a fresh database.
+        Dim sXmlFolder As String = Path.Combine(sFolder, "xml")
+        Directory.CreateDirectory(sXmlFolder)
+        File.Copy(Path.Combine(sFolder, "ForestStats.xml"), Path.Combine(sXmlFolder, "ForestStats.xml"))
+        Dim sFresh As String = OtherFolder("fresh")
+        Directory.SetCurrentDirectory(sFresh)
+        Dim sXml As String = PickedFile(sXmlFolder)
+        Assert.EndsWith("ForestStats.xml", sXml)
+        Assert.Equal("1,1,1,1,3", Counts(New MainIO().ImportXML(sXml)))
+        Assert.Equal(Records(sFolder), Records(sFresh))
+        Assert.Equal("0,0,0,0,0", Counts(New MainIO().ImportXML(sXml)))
+        Assert.Equal(Records(sFolder), Records(sFresh))
+    End Sub
+
+    <Fact>
+    Public Sub SyncBringsInEveryRecordAndARepeatChangesNothing()
+        EnterRecords()
+        Dim sFresh As String = OtherFolder("fresh")
+        Directory.SetCurrentDirectory(sFresh)
+        Dim oSync As New MainIO
+        Dim sDb As String = PickedFile(sFolder)
+        Assert.EndsWith("ForestStats.db", sDb)
+        Assert.Equal("1,1,1,1,3", Counts(NoMessage(Function() oSync.Synchronize(sDb))))
+        Assert.Equal(Records(sFolder), Records(sFresh))
+        Assert.Equal("0,0,0,0,0", Counts(NoMessage(Function() oSync.Synchronize(sDb))))
+        Assert.Equal(Records(sFolder), Records(sFresh))
+    End Sub
+
+    <Fact>
+    Public Sub SyncTakesTheNewerEditOnEachSide()
+        EnterRecords()
+        Dim sOther As String = OtherFolder("other")
+        Assert.Equal("1,1,1,1,3", Counts(NoMessage(Function() oIO.Synchronize(Path.Combine(sOther, "ForestStats.db")))))
+        Threading.Thread.Sleep(1100)
+        ' Here the owner's phone changes; in the other folder the stand's name.
+        Dim drOwner As DataRow = oIO.LandOwnersRead().Rows(0)
+        drOwner("Phone") = "555-0199"
+        Assert.True(IsDate(oIO.LandOwnersSave(drOwner)))
+        Directory.SetCurrentDirectory(sOther)
+        Dim oOther As New MainIO
+        Dim drStand As DataRow = oOther.StandsRead(CDate(oOther.PropertiesRead(CDate(drOwner("Created"))).Rows(0)("Created"))).Rows(0)
+        drStand("Name") = "Ridge top"
+        Assert.Equal("", oOther.StandsSave(drStand))
+        Directory.SetCurrentDirectory(sFolder)
+
+        Assert.Equal("1,0,1,0,0", Counts(NoMessage(Function() oIO.Synchronize(Path.Combine(sOther, "ForestStats.db")))))
+        Assert.Equal(Records(sFolder), Records(sOther))
+        Assert.Contains("555-0199", Records(sOther))
+        Assert.Contains("Ridge top", Records(sFolder))
+    End Sub
+
+    <Fact>
+    Public Sub VersionMismatchIsRefusedAndTheNextFolderStillSyncs()
+        EnterRecords()
+        Dim sOld As String = OtherFolder("old")
+        Using oConn As New SQLiteConnection("URI=file:" & Path.Combine(sOld, "ForestStats.db"))
+            oConn.Open()
+            Using oCmd As New SQLiteCommand("update Version set Version = @Version", oConn)
+                oCmd.Parameters.AddWithValue("@Version", "0.900")
+                oCmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Assert.Equal(0, NoMessage(Function() oIO.Synchronize(Path.Combine(sOld, "ForestStats.db"))).Count)
+        Assert.Equal("", Records(sOld))
+        ' frmSynchronize keeps one MainIO, so the next folder chosen goes through the same one.
+        Dim sGood As String = OtherFolder("good")
+        Assert.Equal("1,1,1,1,3", Counts(NoMessage(Function() oIO.Synchronize(Path.Combine(sGood, "ForestStats.db")))))
+        Assert.Equal(Records(sFolder), Records(sGood))
+    End Sub
+
+End Class
