@@ -120,94 +120,64 @@ Public Class Exporting
             MyBase.New(rb)
         End Sub
 
-        Public Property Name() As String
+        Public ReadOnly Property Name() As String
             Get
                 Return CStr(Me("Name"))
             End Get
-            Set(ByVal value As String)
-                Me("Name") = value
-            End Set
         End Property
 
-        Public Property AddressLine1() As String
+        Public ReadOnly Property AddressLine1() As String
             Get
                 Return CStr(Me("AddressLine1"))
             End Get
-            Set(ByVal value As String)
-                Me("AddressLine1") = value
-            End Set
         End Property
 
-        Public Property AddressLine2() As String
+        Public ReadOnly Property AddressLine2() As String
             Get
                 Return CStr(Me("AddressLine2"))
             End Get
-            Set(ByVal value As String)
-                Me("AddressLine2") = value
-            End Set
         End Property
 
-        Public Property City() As String
+        Public ReadOnly Property City() As String
             Get
                 Return CStr(Me("City"))
             End Get
-            Set(ByVal value As String)
-                Me("City") = value
-            End Set
         End Property
 
-        Public Property State() As String
+        Public ReadOnly Property State() As String
             Get
                 Return CStr(Me("State"))
             End Get
-            Set(ByVal value As String)
-                Me("State") = value
-            End Set
         End Property
 
-        Public Property PostalCode() As String
+        Public ReadOnly Property PostalCode() As String
             Get
                 Return CStr(Me("PostalCode"))
             End Get
-            Set(ByVal value As String)
-                Me("PostalCode") = value
-            End Set
         End Property
 
-        Public Property Phone() As String
+        Public ReadOnly Property Phone() As String
             Get
                 Return CStr(Me("Phone"))
             End Get
-            Set(ByVal value As String)
-                Me("Phone") = value
-            End Set
         End Property
 
-        Public Property EmailAddress() As String
+        Public ReadOnly Property EmailAddress() As String
             Get
                 Return CStr(Me("EmailAddress"))
             End Get
-            Set(ByVal value As String)
-                Me("EmailAddress") = value
-            End Set
         End Property
 
-        Public Property Created() As Date
+        Public ReadOnly Property Created() As Date
             Get
                 Return CDate(Me("Created"))
             End Get
-            Set(ByVal value As Date)
-                Me("Created") = value
-            End Set
         End Property
 
-        Public Property LastUpdate() As Date
+        Public ReadOnly Property LastUpdate() As Date
             Get
                 Return CDate(Me("LastUpdate"))
             End Get
-            Set(ByVal value As Date)
-                Me("LastUpdate") = value
-            End Set
         End Property
 
         Public Function GetPropertiesRows() As PropertiesRow()
@@ -254,94 +224,64 @@ Public Class Exporting
             MyBase.New(rb)
         End Sub
 
-        Public Property Description() As String
+        Public ReadOnly Property Description() As String
             Get
                 Return CStr(Me("Description"))
             End Get
-            Set(ByVal value As String)
-                Me("Description") = value
-            End Set
         End Property
 
-        Public Property Section() As String
+        Public ReadOnly Property Section() As String
             Get
                 Return CStr(Me("Section"))
             End Get
-            Set(ByVal value As String)
-                Me("Section") = value
-            End Set
         End Property
 
-        Public Property Township() As String
+        Public ReadOnly Property Township() As String
             Get
                 Return CStr(Me("Township"))
             End Get
-            Set(ByVal value As String)
-                Me("Township") = value
-            End Set
         End Property
 
-        Public Property County() As String
+        Public ReadOnly Property County() As String
             Get
                 Return CStr(Me("County"))
             End Get
-            Set(ByVal value As String)
-                Me("County") = value
-            End Set
         End Property
 
-        Public Property LandOwner() As Date
+        Public ReadOnly Property LandOwner() As Date
             Get
                 Return CDate(Me("LandOwner"))
             End Get
-            Set(ByVal value As Date)
-                Me("LandOwner") = value
-            End Set
         End Property
 
-        Public Property Created() As Date
+        Public ReadOnly Property Created() As Date
             Get
                 Return CDate(Me("Created"))
             End Get
-            Set(ByVal value As Date)
-                Me("Created") = value
-            End Set
         End Property
 
-        Public Property LastUpdate() As Date
+        Public ReadOnly Property LastUpdate() As Date
             Get
                 Return CDate(Me("LastUpdate"))
             End Get
-            Set(ByVal value As Date)
-                Me("LastUpdate") = value
-            End Set
         End Property
 
-        Public Property Range() As String
+        Public ReadOnly Property Range() As String
             Get
                 Return CStr(Me("Range"))
             End Get
-            Set(ByVal value As String)
-                Me("Range") = value
-            End Set
         End Property
 
-        Public Property State() As String
+        Public ReadOnly Property State() As String
             Get
                 Return CStr(Me("State"))
             End Get
-            Set(ByVal value As String)
-                Me("State") = value
-            End Set
         End Property
 
-        Public Property Timber() As Boolean
+        Public ReadOnly Property Timber() As Boolean
             Get
                 Return CBool(Me("Timber"))
             End Get
-            Set(ByVal value As Boolean)
-                Me("Timber") = value
-            End Set
         End Property
 
         Public Function GetStandsRows() As StandsRow()
@@ -389,122 +329,83 @@ Public Class Exporting
             MyBase.New(rb)
         End Sub
 
-        Public Property Description() As String
+        Public ReadOnly Property Description() As String
             Get
                 Return CStr(Me("Description"))
             End Get
-            Set(ByVal value As String)
-                Me("Description") = value
-            End Set
         End Property
 
-        Public Property Acreage() As Long
+        Public ReadOnly Property Acreage() As Long
             Get
                 Return CLng(Me("Acreage"))
             End Get
-            Set(ByVal value As Long)
-                Me("Acreage") = value
-            End Set
         End Property
 
-        Public Property ReadingDate() As Date
+        Public ReadOnly Property ReadingDate() As Date
             Get
                 Return CDate(Me("ReadingDate"))
             End Get
-            Set(ByVal value As Date)
-                Me("ReadingDate") = value
-            End Set
         End Property
 
-        Public Property PrismFactor() As Long
+        Public ReadOnly Property PrismFactor() As Long
             Get
                 Return CLng(Me("PrismFactor"))
             End Get
-            Set(ByVal value As Long)
-                Me("PrismFactor") = value
-            End Set
         End Property
 
-        Public Property Slope() As Long
+        Public ReadOnly Property Slope() As Long
             Get
                 Return CLng(Me("Slope"))
             End Get
-            Set(ByVal value As Long)
-                Me("Slope") = value
-            End Set
         End Property
 
-        Public Property GPS() As String
+        Public ReadOnly Property GPS() As String
             Get
                 Return CStr(Me("GPS"))
             End Get
-            Set(ByVal value As String)
-                Me("GPS") = value
-            End Set
         End Property
 
-        Public Property Created() As Date
+        Public ReadOnly Property Created() As Date
             Get
                 Return CDate(Me("Created"))
             End Get
-            Set(ByVal value As Date)
-                Me("Created") = value
-            End Set
         End Property
 
-        Public Property LastUpdate() As Date
+        Public ReadOnly Property LastUpdate() As Date
             Get
                 Return CDate(Me("LastUpdate"))
             End Get
-            Set(ByVal value As Date)
-                Me("LastUpdate") = value
-            End Set
         End Property
 
         ' Column "Property"; the leading underscore avoids the keyword.
-        Public Property _Property() As Date
+        Public ReadOnly Property _Property() As Date
             Get
                 Return CDate(Me("Property"))
             End Get
-            Set(ByVal value As Date)
-                Me("Property") = value
-            End Set
         End Property
 
-        Public Property StandingTree() As Boolean
+        Public ReadOnly Property StandingTree() As Boolean
             Get
                 Return CBool(Me("StandingTree"))
             End Get
-            Set(ByVal value As Boolean)
-                Me("StandingTree") = value
-            End Set
         End Property
 
-        Public Property Name() As String
+        Public ReadOnly Property Name() As String
             Get
                 Return CStr(Me("Name"))
             End Get
-            Set(ByVal value As String)
-                Me("Name") = value
-            End Set
         End Property
 
-        Public Property Practice() As String
+        Public ReadOnly Property Practice() As String
             Get
                 Return CStr(Me("Practice"))
             End Get
-            Set(ByVal value As String)
-                Me("Practice") = value
-            End Set
         End Property
 
-        Public Property PracticeYear() As String
+        Public ReadOnly Property PracticeYear() As String
             Get
                 Return CStr(Me("PracticeYear"))
             End Get
-            Set(ByVal value As String)
-                Me("PracticeYear") = value
-            End Set
         End Property
 
         Public Function GetPlotsRows() As PlotsRow()
@@ -548,40 +449,28 @@ Public Class Exporting
             MyBase.New(rb)
         End Sub
 
-        Public Property Notes() As String
+        Public ReadOnly Property Notes() As String
             Get
                 Return CStr(Me("Notes"))
             End Get
-            Set(ByVal value As String)
-                Me("Notes") = value
-            End Set
         End Property
 
-        Public Property Stand() As Date
+        Public ReadOnly Property Stand() As Date
             Get
                 Return CDate(Me("Stand"))
             End Get
-            Set(ByVal value As Date)
-                Me("Stand") = value
-            End Set
         End Property
 
-        Public Property Created() As Date
+        Public ReadOnly Property Created() As Date
             Get
                 Return CDate(Me("Created"))
             End Get
-            Set(ByVal value As Date)
-                Me("Created") = value
-            End Set
         End Property
 
-        Public Property LastUpdate() As Date
+        Public ReadOnly Property LastUpdate() As Date
             Get
                 Return CDate(Me("LastUpdate"))
             End Get
-            Set(ByVal value As Date)
-                Me("LastUpdate") = value
-            End Set
         End Property
 
         Public Function GetTreesRows() As TreesRow()
@@ -628,103 +517,70 @@ Public Class Exporting
             MyBase.New(rb)
         End Sub
 
-        Public Property SpeciesCode() As String
+        Public ReadOnly Property SpeciesCode() As String
             Get
                 Return CStr(Me("SpeciesCode"))
             End Get
-            Set(ByVal value As String)
-                Me("SpeciesCode") = value
-            End Set
         End Property
 
-        Public Property ClassID() As String
+        Public ReadOnly Property ClassID() As String
             Get
                 Return CStr(Me("ClassID"))
             End Get
-            Set(ByVal value As String)
-                Me("ClassID") = value
-            End Set
         End Property
 
-        Public Property DBH() As Long
+        Public ReadOnly Property DBH() As Long
             Get
                 Return CLng(Me("DBH"))
             End Get
-            Set(ByVal value As Long)
-                Me("DBH") = value
-            End Set
         End Property
 
-        Public Property Length() As Decimal
+        Public ReadOnly Property Length() As Decimal
             Get
                 Return CDec(Me("Length"))
             End Get
-            Set(ByVal value As Decimal)
-                Me("Length") = value
-            End Set
         End Property
 
-        Public Property TenYear() As String
+        Public ReadOnly Property TenYear() As String
             Get
                 Return CStr(Me("TenYear"))
             End Get
-            Set(ByVal value As String)
-                Me("TenYear") = value
-            End Set
         End Property
 
-        Public Property Quantity() As Long
+        Public ReadOnly Property Quantity() As Long
             Get
                 Return CLng(Me("Quantity"))
             End Get
-            Set(ByVal value As Long)
-                Me("Quantity") = value
-            End Set
         End Property
 
-        Public Property TaperFactor() As Long
+        Public ReadOnly Property TaperFactor() As Long
             Get
                 Return CLng(Me("TaperFactor"))
             End Get
-            Set(ByVal value As Long)
-                Me("TaperFactor") = value
-            End Set
         End Property
 
-        Public Property Plot() As Date
+        Public ReadOnly Property Plot() As Date
             Get
                 Return CDate(Me("Plot"))
             End Get
-            Set(ByVal value As Date)
-                Me("Plot") = value
-            End Set
         End Property
 
-        Public Property Created() As Date
+        Public ReadOnly Property Created() As Date
             Get
                 Return CDate(Me("Created"))
             End Get
-            Set(ByVal value As Date)
-                Me("Created") = value
-            End Set
         End Property
 
-        Public Property LastUpdate() As Date
+        Public ReadOnly Property LastUpdate() As Date
             Get
                 Return CDate(Me("LastUpdate"))
             End Get
-            Set(ByVal value As Date)
-                Me("LastUpdate") = value
-            End Set
         End Property
 
-        Public Property TreeID() As Long
+        Public ReadOnly Property TreeID() As Long
             Get
                 Return CLng(Me("TreeID"))
             End Get
-            Set(ByVal value As Long)
-                Me("TreeID") = value
-            End Set
         End Property
     End Class
 
