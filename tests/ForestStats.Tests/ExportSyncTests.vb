@@ -10,55 +10,9 @@ Public Class ExportSyncTests
 
     Private ReadOnly oIO As New MainIO
 
-    ''' <summary>
-    ''' Enters an owner, property, stand, plot and three trees in the current folder's database through
-    ''' MainIO's save routines, building each row from the matching Read as frmMain's *SaveRtn do.
-    ''' </summary>
+    ''' <summary>An owner, property, stand, plot and three trees, entered through MainIO's save routines.</summary>
     Private Sub EnterRecords()
-        Dim dtOwners As DataTable = oIO.LandOwnersRead()
-        Dim drOwner As DataRow = dtOwners.NewRow
-        drOwner("Name") = "Ann O'Hara" : drOwner("AddressLine1") = "1 Oak Rd" : drOwner("AddressLine2") = ""
-        drOwner("City") = "Ames" : drOwner("State") = "IA" : drOwner("PostalCode") = "50010"
-        drOwner("Phone") = "555-0100" : drOwner("EMailAddress") = "ann@example.com"
-        drOwner("Created") = #1/1/1900# : drOwner("LastUpdate") = Now
-        dtOwners.Rows.Add(drOwner)
-        Assert.True(IsDate(oIO.LandOwnersSave(drOwner)))
-        Dim dtOwner As Date = CDate(oIO.LandOwnersRead().Rows(0)("Created"))
-
-        Dim dtProperties As DataTable = oIO.PropertiesRead(dtOwner)
-        Dim drProperty As DataRow = dtProperties.NewRow
-        drProperty("Description") = "North forty" : drProperty("Section") = "12" : drProperty("County") = "Story"
-        drProperty("Township") = "83N" : drProperty("Range") = "24W" : drProperty("State") = "IA" : drProperty("Timber") = False
-        drProperty("LandOwner") = dtOwner : drProperty("Created") = #1/1/1900# : drProperty("LastUpdate") = Now
-        dtProperties.Rows.Add(drProperty)
-        Assert.Equal("", oIO.PropertiesSave(drProperty))
-        Dim dtProperty As Date = CDate(oIO.PropertiesRead(dtOwner).Rows(0)("Created"))
-
-        Dim dtStands As DataTable = oIO.StandsRead(dtProperty)
-        Dim drStand As DataRow = dtStands.NewRow
-        drStand("Name") = "Ridge" : drStand("Description") = "Oak ridge" : drStand("GPS") = "42.0,-93.6"
-        drStand("Acreage") = 12D : drStand("ReadingDate") = #5/1/2024# : drStand("PrismFactor") = 10 : drStand("Slope") = 5
-        drStand("StandingTree") = True : drStand("PracticeID") = 0 : drStand("PracticeYear") = ""
-        drStand("Property") = dtProperty : drStand("Created") = #1/1/1900# : drStand("LastUpdate") = Now
-        dtStands.Rows.Add(drStand)
-        Assert.Equal("", oIO.StandsSave(drStand))
-        Dim dtStand As Date = CDate(oIO.StandsRead(dtProperty).Rows(0)("Created"))
-
-        Dim dtPlots As DataTable = oIO.PlotsRead(dtStand)
-        Dim drPlot As DataRow = dtPlots.NewRow
-        drPlot("Notes") = "Plot 1" : drPlot("Stand") = dtStand : drPlot("Created") = #1/1/1900# : drPlot("LastUpdate") = Now
-        dtPlots.Rows.Add(drPlot)
-        Assert.Equal("", oIO.PlotsSave(drPlot))
-        Dim dtPlot As Date = CDate(oIO.PlotsRead(dtStand).Rows(0)("Created"))
-
-        Dim dtTrees As DataTable = oIO.TreesRead(dtPlot)
-        For Each oTree As Object() In {New Object() {"WO", 14, 32, "1"}, New Object() {"RO", 18, 48, "2"}, New Object() {"SM", 11, 16, "S"}}
-            Dim drTree As DataRow = dtTrees.NewRow
-            drTree("SpeciesCode") = oTree(0) : drTree("DBH") = oTree(1) : drTree("Length") = oTree(2)
-            drTree("ClassID") = oTree(3) : drTree("Quantity") = 1 : drTree("TenYear") = ""
-            dtTrees.Rows.Add(drTree)
-        Next
-        Assert.Equal("", oIO.TreesSave(dtPlot, dtTrees))
+        SaveInventory(oIO, False, {"WO", 14, 32, "1", 1}, {"RO", 18, 48, "2", 1}, {"SM", 11, 16, "S", 1})
     End Sub
 
     ''' <summary>Every row of the five levels in a folder's database, one sorted line per row.</summary>
@@ -130,7 +84,7 @@ Public Class ExportSyncTests
         Dim aCsv() As String = File.ReadAllLines(Path.Combine(sFolder, "ForestStats.csv"))
         Dim aTxt() As String = File.ReadAllLines(Path.Combine(sFolder, "ForestStats.txt"))
         Assert.Equal(4, aCsv.Length)
-        Assert.StartsWith("""Ann O'Hara"",""1 Oak Rd"",", aCsv(1))
+        Assert.StartsWith("""Ann Birch"",""1 Mill Road"",", aCsv(1))
         Assert.Contains(",""Plot 1"",", aCsv(1))
         ' Tab-separated, one line per tree with all 43 columns; column 34 is the species.
         Assert.Equal(4, aTxt.Length)

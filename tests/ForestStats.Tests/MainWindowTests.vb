@@ -20,7 +20,7 @@ Public Class MainWindowTests
 
     ''' <summary>Opens the trees tab on the one plot of the saved inventory.</summary>
     Private Sub OpenTreesTab(bTimber As Boolean)
-        ReportTests.SaveInventory(oIO, bTimber)
+        SaveInventory(oIO, bTimber)
         frmWindow.chkPropTimber.Checked = bTimber
         SetField("bChange", False)
         SetField("dtPlotSelect", CDate(Scalar("select Created from Plots")))

@@ -3,56 +3,6 @@ Public Class ReportTests
 
     Private ReadOnly oIO As New MainIO
 
-    ''' <summary>
-    ''' Saves a land owner, a property, a stand and a plot through MainIO the way frmMain's save
-    ''' routines build their rows, then the plot's trees (species, DBH, length, class, quantity), and
-    ''' stores the selection as Reporting does. A timber property gets its stand and plot from
-    ''' PropertiesTimberCreated. A normal stand is one plot cruised with a BAF 10 prism on 12 acres.
-    ''' </summary>
-    Friend Shared Sub SaveInventory(oIO As MainIO, bTimber As Boolean, ParamArray oTrees()() As Object)
-        ' Records are keyed by their save time to the second, so each inventory starts on a new one.
-        Threading.Thread.Sleep(1000 - Now.Millisecond)
-        Dim drOwner As DataRow = oIO.LandOwnersRead().NewRow
-        drOwner("Name") = "Ann Birch" : drOwner("AddressLine1") = "1 Mill Road" : drOwner("AddressLine2") = ""
-        drOwner("City") = "Salem" : drOwner("State") = "IN" : drOwner("PostalCode") = "47167"
-        drOwner("Phone") = "555-0100" : drOwner("EMailAddress") = "" : drOwner("Created") = #1/1/1900#
-        Dim dtOwner As Date = CDate(oIO.LandOwnersSave(drOwner))
-
-        Dim drProp As DataRow = oIO.PropertiesRead(dtOwner).NewRow
-        drProp("Description") = "Home forty" : drProp("State") = "IN" : drProp("County") = "Washington"
-        drProp("Township") = "2N" : drProp("Range") = "4E" : drProp("Section") = "12"
-        drProp("LandOwner") = dtOwner : drProp("Created") = #1/1/1900# : drProp("LastUpdate") = Now
-        drProp("Timber") = bTimber
-        Assert.Equal("", oIO.PropertiesSave(drProp))
-        If bTimber Then Assert.True(oIO.PropertiesTimberCreated(drProp("LastUpdate")))
-        Dim dtProp As Date = oIO.PropertiesRead(dtOwner).Rows(0)("Created")
-
-        If Not bTimber Then
-            Dim drStand As DataRow = oIO.StandsRead(dtProp).NewRow
-            drStand("Name") = "North" : drStand("Description") = "Upland hardwoods" : drStand("Acreage") = 12
-            drStand("ReadingDate") = Today : drStand("PrismFactor") = 10 : drStand("Slope") = 0 : drStand("GPS") = ""
-            drStand("Property") = dtProp : drStand("StandingTree") = True : drStand("PracticeID") = 0
-            drStand("PracticeYear") = "" : drStand("Created") = #1/1/1900# : drStand("LastUpdate") = Now
-            Assert.Equal("", oIO.StandsSave(drStand))
-            Dim drPlot As DataRow = oIO.PlotsRead(#1/1/1900#).NewRow
-            drPlot("Notes") = "Plot 1" : drPlot("Stand") = oIO.StandsRead(dtProp).Rows(0)("Created")
-            drPlot("Created") = #1/1/1900# : drPlot("LastUpdate") = Now
-            Assert.Equal("", oIO.PlotsSave(drPlot))
-        End If
-        Dim dtStand As Date = oIO.StandsRead(dtProp).Rows(0)("Created")
-        Dim dtPlot As Date = oIO.PlotsRead(dtStand).Rows(0)("Created")
-
-        Dim dtTrees As DataTable = oIO.TreesRead(dtPlot)
-        For Each oTree As Object() In oTrees
-            Dim drTree As DataRow = dtTrees.NewRow
-            drTree("SpeciesCode") = oTree(0) : drTree("DBH") = oTree(1) : drTree("Length") = oTree(2)
-            drTree("ClassID") = oTree(3) : drTree("Quantity") = oTree(4) : drTree("TenYear") = ""
-            dtTrees.Rows.Add(drTree)
-        Next
-        Assert.Equal("", oIO.TreesSave(dtPlot, dtTrees))
-        Assert.Equal("", oIO.CurrentSelectionSave(dtOwner, dtProp, dtStand, dtPlot, #1/1/1900#))
-    End Sub
-
     ''' <summary>Loads a report as Retrieve Report does and gives the rows the viewer shows.</summary>
     Private Function ShowReport(sName As String) As DataTable
         Using vwrReport As New CrystalDecisions.Windows.Forms.CrystalReportViewer
