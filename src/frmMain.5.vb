@@ -4,32 +4,32 @@ Option Explicit On
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub pctSpecies_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctSpecies.Click
+    Private Sub pctSpecies_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctSpecies.Click, itmScrnSpecies.Click
         CallSpeciesForm()
     End Sub
-    Private Sub pctStates_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctStates.Click
+    Private Sub pctStates_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctStates.Click, itmScrnStates.Click
         CallStatesForm()
     End Sub
-    Private Sub pctTreeClasses_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctTreeClasses.Click
+    Private Sub pctTreeClasses_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctTreeClasses.Click, itmScrnTreeClasses.Click
         CallTreeClassesForm()
     End Sub
-    Private Sub pctUnitOfMeasure_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctUnitOfMeasure.Click
+    Private Sub pctUnitOfMeasure_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctUnitOfMeasure.Click, itmScrnUnitOfMeasure.Click
         CallUnitOfMeasureForm()
     End Sub
-    Private Sub pctExportData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctExportData.Click
+    Private Sub pctExportData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctExportData.Click, itmScrnExportData.Click
         CallCopyingForm()
     End Sub
     Private Sub pctReport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctReport.Click
         ' The picture buttons pass through the same menu-item gates as the tabs.
         If itmScrnReports.Enabled Then tabMain.SelectedIndex = 6
     End Sub
-    Private Sub pctStands_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctStands.Click
+    Private Sub pctStands_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctStands.Click, itmScrnStands.Click
         If itmScrnStands.Enabled Then tabMain.SelectedIndex = 3
     End Sub
-    Private Sub pctPlots_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctPlots.Click
+    Private Sub pctPlots_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctPlots.Click, itmScrnPlots.Click
         If itmScrnPlots.Enabled Then tabMain.SelectedIndex = 4
     End Sub
-    Private Sub pctTrees_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctTrees.Click
+    Private Sub pctTrees_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctTrees.Click, itmScrnTrees.Click
         If itmScrnTrees.Enabled Then tabMain.SelectedIndex = 5
     End Sub
     Private Sub tabMain_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabMain.SelectedIndexChanged
@@ -659,21 +659,6 @@ ErrorHandler:
     Private Sub CallCopyingForm()
         CallForm(frmCopying)
     End Sub
-    Private Sub itmScrnSpecies_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnSpecies.Click
-        CallSpeciesForm()
-    End Sub
-    Private Sub itmScrnStates_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnStates.Click
-        CallStatesForm()
-    End Sub
-    Private Sub itmScrnTreeClasses_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnTreeClasses.Click
-        CallTreeClassesForm()
-    End Sub
-    Private Sub itmScrnUnitOfMeasure_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnUnitOfMeasure.Click
-        CallUnitOfMeasureForm()
-    End Sub
-    Private Sub itmScrnExportData_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnExportData.Click
-        CallCopyingForm()
-    End Sub
     Private Sub pctSurveyor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctSurveyor.Click, itmScrnSurveyor.Click
         CallForm(frmSurveyor)
     End Sub
@@ -697,15 +682,6 @@ ErrorHandler:
     End Sub
     Private Sub pctProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pctProperties.Click, itmScrnProperties.Click
         If itmScrnProperties.Enabled Then tabMain.SelectedIndex = 2
-    End Sub
-    Private Sub itmScrnStands_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnStands.Click
-        If itmScrnStands.Enabled Then tabMain.SelectedIndex = 3
-    End Sub
-    Private Sub itmScrnPlots_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnPlots.Click
-        If itmScrnPlots.Enabled Then tabMain.SelectedIndex = 4
-    End Sub
-    Private Sub itmScrnTrees_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles itmScrnTrees.Click
-        If itmScrnTrees.Enabled Then tabMain.SelectedIndex = 5
     End Sub
     ''' <summary>
     ''' Auto-completes a ComboBox from its list: the first item that starts with the text up to the
