@@ -472,7 +472,7 @@ Partial Public Class frmMain
             frmTreeClassSplit.frmParent = Me
             frmTreeClassSplit.ShowInTaskbar = False
             frmTreeClassSplit.Show()
-            System.Windows.Forms.Form.ActiveForm.TopMost = True
+            frmTreeClassSplit.TopMost = True
             frmTreeClassSplit.BringToFront()
             GoTo 999
 
@@ -485,7 +485,7 @@ NoInstance:
             frmTreeClassSplit.frmParent = Me
             frmTreeClassSplit.ShowInTaskbar = False
             frmTreeClassSplit.Show()
-            System.Windows.Forms.Form.ActiveForm.TopMost = True
+            frmTreeClassSplit.TopMost = True
         End If
         ' else do nothing
 999:

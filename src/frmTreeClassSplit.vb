@@ -326,6 +326,8 @@ Public Class frmTreeClassSplit
     ''' The form closes even when SaveRtn fails, because its errors are swallowed.
     ''' </summary>
     Private Sub itmSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmSave.Click
+        ' A hidden item still answers its access key under Mono; only a 100% total is saved.
+        If Not itmSave.Visible Then Exit Sub
         Call SaveRtn()
         Call Me.Close()
     End Sub

@@ -137,15 +137,14 @@ Public Class frmUnitOfMeasure
         ' Show on a form that was closed and disposed throws, which jumps to L0 to create a fresh
         ' instance.
         frmUserDefined.Show()
-        ' Must be set to whatever last form was but must force the first one to be useful
-        Form.ActiveForm.TopMost = True
+        frmUserDefined.TopMost = True
         frmUserDefined.BringToFront()
         Exit Sub
 L0:     ' New instance of the form is required
         On Error GoTo 0
         frmUserDefined = New frmUnitofMeasureUserDefined
         frmUserDefined.Show()
-        Form.ActiveForm.TopMost = True
+        frmUserDefined.TopMost = True
     End Sub
 
 #End Region

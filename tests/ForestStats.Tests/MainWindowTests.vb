@@ -73,21 +73,25 @@ Public Class MainWindowTests
         Assert.Equal({"RO", "16", "32", "2"}, {drTree("SpeciesCode"), drTree("DBH"), drTree("Length"), drTree("Quantity")}.Select(Function(o) CStr(o)))
     End Sub
 
+    ''' <summary>Chooses Split as the first row's class and returns the dialog that opened.</summary>
+    Private Function OpenSplitDialog() As frmTreeClassSplit
+        CType(TreeRows()(4), ComboBox).SelectedItem = "Split"
+        Return GetType(frmMain).GetField("frmTreeClassSplit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(frmWindow)
+    End Function
+
+    Private Sub SetShares(frmSplit As frmTreeClassSplit, ParamArray aShares() As Integer)
+        For iClass As Integer = 0 To aShares.Length - 1
+            CType(frmSplit.Controls(iClass * 2 + 1), ComboBox).SelectedIndex = aShares(iClass)
+        Next
+    End Sub
+
     <Fact>
     Public Sub ASplitIntoOneClassIsReadAsThatClassForTheWholeVolume()
         OpenTreesTab(True)
         TreeRows()(2).Text = "16"
         TreeRows()(3).Text = "32"
-        ' Choosing Split opens the dialog as LoadTreeClassSplit does; it is opened here directly,
-        ' since with no window manager there is no active form for it to put on top.
-        SetField("bTreePopulate", True)
-        CType(TreeRows()(4), ComboBox).SelectedItem = "Split"
-        SetField("bTreePopulate", False)
-        Dim frmSplit As New frmTreeClassSplit With {.iSplitIndex = 8, .sPassedSplit = "", .frmParent = frmWindow}
-        frmSplit.Show()
-        For iClass As Integer = 0 To 2
-            CType(frmSplit.Controls(iClass * 2 + 1), ComboBox).SelectedIndex = If(iClass = 0, 100, 0)
-        Next
+        Dim frmSplit As frmTreeClassSplit = OpenSplitDialog()
+        SetShares(frmSplit, 100, 0, 0)
 
         frmSplit.itmSave.PerformClick()
 
@@ -95,6 +99,29 @@ Public Class MainWindowTests
         Assert.True(CallPrivate(frmWindow, "TreesSaveRtn"))
         Assert.True(oIO.ReportExtract())
         Assert.True(CDbl(Scalar("select Volume from TreesCalcTimber where ClassID = 'P' and Split = 100")) > 0)
+    End Sub
+
+    <Fact>
+    Public Sub TheSplitDialogOpensOnceOnTopAndLeavesTheMainWindowBelowIt()
+        OpenTreesTab(True)
+        Dim frmSplit As frmTreeClassSplit = OpenSplitDialog()
+
+        Assert.Equal({frmSplit}, Application.OpenForms.OfType(Of frmTreeClassSplit)().Where(Function(f) f.frmParent Is frmWindow))
+        Assert.True(frmSplit.TopMost)
+        Assert.False(frmWindow.TopMost)
+    End Sub
+
+    <Fact>
+    Public Sub SaveInTheSplitDialogChangesNothingUnlessTheSharesTotal100()
+        OpenTreesTab(True)
+        Dim frmSplit As frmTreeClassSplit = OpenSplitDialog()
+        Dim sDefault As String = TreeRows()(8).Text
+        SetShares(frmSplit, 40, 40, 34)
+
+        frmSplit.itmSave.PerformClick()
+
+        Assert.Equal(sDefault, TreeRows()(8).Text)
+        Assert.True(frmSplit.Visible)
     End Sub
 
 End Class
