@@ -127,6 +127,7 @@ Partial Public Class MainIO
                 curRead.Close()
                 GoTo exit_function
             End If
+            curRead.Close()
         End If
         '400:
         If Len(Trim(sErrorMsg)) = 0 Then
@@ -281,6 +282,7 @@ ErrorHandler:
 
         aList = UnitOfMeasureList()
         avDT = UnitOfMeasureRead()
+        If avDT Is Nothing Then Return sMainTitle
         ' FormulaCode is one-based and only the first row counts. FormulaCode 1 becomes index 0
         ' and gives "ForestStats - Doyle Sampling using Mesavage & Girard (16-ft Logs)"; 7 gives
         ' the user-defined name.

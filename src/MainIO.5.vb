@@ -174,11 +174,14 @@ PROC_ERR:
 
 110:    Dim row As DataRow
 120:    Dim tblSpecies As DataTable = SpeciesRead()
+        Dim oTrans As SQLiteTransaction = Nothing
 
 200:    If Not EstablishConnection() Then
             sMessage = "Error during save: Connection could not be established"
         Else
 
+            ' The delete and the inserts stand or fall together, so a row that fails keeps the old trees.
+            oTrans = oConn.BeginTransaction()
 210:        sMessage = TreesDelete(dtPlot)
 
             ' Inserts run only when the delete returned no message.
@@ -210,8 +213,7 @@ PROC_ERR:
                     oCmd.Parameters.AddWithValue("@ClassID", row("ClassID").ToString())
                     oCmd.Parameters.AddWithValue("@TenYear", row("TenYear").ToString())
                     ' A blank or non-numeric DBH, Length or Quantity makes CInt or CDbl fail. The
-                    ' method then returns the internal error after the plot's old trees are
-                    ' already deleted.
+                    ' method then returns the internal error and the plot's old trees stay.
                     oCmd.Parameters.AddWithValue("@DBH", CInt(row("DBH")))
                     oCmd.Parameters.AddWithValue("@Length", CDbl(row("Length")))
                     oCmd.Parameters.AddWithValue("@Quantity", CInt(row("Quantity")))
@@ -236,12 +238,14 @@ PROC_ERR:
                 oCmd.Parameters.Clear()
 
             End If
+            oTrans.Commit()
 
         End If
 
 999:    Return sMessage
 
 PROC_ERR:
+        If Not oTrans Is Nothing Then oTrans.Rollback()
         Return "Internal Error (" & Err.Erl & "): " & Err.Description
 
     End Function

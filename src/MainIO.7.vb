@@ -54,13 +54,13 @@ Partial Public Class MainIO
 220:        Select Case iFormula
                 Case 2, 5
                     '   RTD formula
-                    dGrossVolume = 17.53508 * dLengthDivisor - 0.59242 * dLengthDivisor ^ 2 - 22.50365 + (3.02988 - 0.02302 * dLengthDivisor ^ 2 - 4.34381 * dLengthDivisor) * iDBH + (0.51593 * dLengthDivisor - 0.02035 * dLengthDivisor ^ 2 + 0.01969) * iDBH ^ 2
+                    dGrossVolume = 17.53508 * dLengthDivisor - 0.59242 * dLengthDivisor ^ 2 - 22.50365 + (3.02988 - 0.02302 * dLengthDivisor ^ 2 - 4.34381 * dLengthDivisor) * iDBH + (0.51593 * dLengthDivisor - 0.02035 * dLengthDivisor ^ 2 - 0.01969) * iDBH ^ 2
                 Case 3, 6
                     '   Formula for types 3 and 6
                     dGrossVolume = 1.52968 * dLengthDivisor ^ 2 + 9.58615 * dLengthDivisor - 13.35212 + (1.7962 - 0.27465 * dLengthDivisor ^ 2 - 2.59995 * dLengthDivisor) * iDBH + (0.04482 - 0.00961 * dLengthDivisor ^ 2 + 0.45997 * dLengthDivisor) * iDBH ^ 2
                 Case Else
                     '   Default formula
-                    dGrossVolume = 0.55743 * dLengthDivisor ^ 2 + 41.51275 * dLengthDivisor - 29.27337 + (2.78043 - 0.04516 * dLengthDivisor ^ 2 - 8.77272 * dLengthDivisor) * iDBH + (0.04177 - 0.01578 * dLengthDivisor ^ 2 + 0.59042 * dLengthDivisor) * iDBH ^ 2
+                    dGrossVolume = 0.55743 * dLengthDivisor ^ 2 + 41.51275 * dLengthDivisor - 29.37337 + (2.78043 - 0.04516 * dLengthDivisor ^ 2 - 8.77272 * dLengthDivisor) * iDBH + (0.04177 - 0.01578 * dLengthDivisor ^ 2 + 0.59042 * dLengthDivisor) * iDBH ^ 2
             End Select
             Dim dAdjFactor As Decimal
 230:        dAdjFactor = (iTaperFactor - 78) * 0.03

@@ -348,10 +348,12 @@ ErrHandler:
                             'Write line
 345:                        sCombinded = ""
                             For lCount = LBound(drExport) To UBound(drExport)
+                                ' A quote inside a value is doubled in a CSV field; a tab or line
+                                ' break in a TXT value becomes a space, so each tree stays one line.
                                 If bCSV Then
-                                    sCombinded = sCombinded & """" & drExport(lCount) & """"
+                                    sCombinded = sCombinded & """" & Replace(drExport(lCount), """", """""") & """"
                                 Else
-                                    sCombinded = sCombinded & drExport(lCount)
+                                    sCombinded = sCombinded & Replace(Replace(Replace(drExport(lCount), vbTab, " "), vbCr, " "), vbLf, " ")
                                 End If
                                 If lCount < UBound(drExport) Then
                                     If bCSV Then
@@ -373,6 +375,7 @@ ErrHandler:
 999:    Return True
 
 ErrHandler:
+        If Not sw Is Nothing Then sw.Close()
         MsgBox("Error (" & Err.Erl & "): " & Err.Description)
         Return False
     End Function

@@ -139,6 +139,21 @@ Public Class DataLayerTests
     End Sub
 
     <Fact>
+    Public Sub ATreeRowThatCannotBeSavedLeavesThePlotsTreesAsTheyWere()
+        Dim oIO As New MainIO
+        SaveInventory(oIO, False, {"RO", 14, 32, "1", 3})
+        Dim dtPlot As Date = CDate(Scalar("select Created from Plots"))
+        Dim dtTrees As DataTable = oIO.TreesRead(dtPlot)
+        dtTrees.Rows.Add("WO", 12, 24, "2", "", 1)
+        dtTrees.Rows(0)("DBH") = DBNull.Value
+
+        Assert.StartsWith("Internal Error", oIO.TreesSave(dtPlot, dtTrees))
+
+        Dim drTree As DataRow = oIO.TreesRead(dtPlot).Rows.Cast(Of DataRow).Single()
+        Assert.Equal({"RO", "14", "3"}, {drTree("SpeciesCode"), drTree("DBH"), drTree("Quantity")}.Select(Function(o) CStr(o)))
+    End Sub
+
+    <Fact>
     Public Sub PracticesAreAddedRenamedFoundAndDeleted()
         Dim oIO As New MainIO
         Dim dt As DataTable = oIO.PracticesRead()

@@ -77,6 +77,9 @@ Public Class ExportSyncTests
     <Fact>
     Public Sub ExportWritesEachFileAndTheXmlImportsIntoAFreshDatabase()
         EnterRecords()
+        Dim drPlot As DataRow = oIO.PlotsRead(CDate(Scalar("select Created from Stands"))).Rows(0)
+        drPlot("Notes") = "Plot ""A""" & vbTab & "1"
+        Assert.Equal("", oIO.PlotsSave(drPlot))
         ' The folder as frmCopying's txtLocation holds it, without a trailing separator.
         Assert.True(NoMessage(Function() oIO.Exporting(sFolder)))
         Assert.True(NoMessage(Function() oIO.ExportToCSV(sFolder, True)))
@@ -85,9 +88,10 @@ Public Class ExportSyncTests
         Dim aTxt() As String = File.ReadAllLines(Path.Combine(sFolder, "ForestStats.txt"))
         Assert.Equal(4, aCsv.Length)
         Assert.StartsWith("""Ann Birch"",""1 Mill Road"",", aCsv(1))
-        Assert.Contains(",""Plot 1"",", aCsv(1))
+        Assert.Contains(",""Plot """"A""""" & vbTab & "1"",", aCsv(1))
         ' Tab-separated, one line per tree with all 43 columns; column 34 is the species.
         Assert.Equal(4, aTxt.Length)
+        Assert.Equal("Plot ""A"" 1", aTxt(1).Split(ControlChars.Tab)(31))
         Assert.Equal({"RO", "SM", "WO"}, aTxt.Skip(1).Select(Function(s) s.Split(ControlChars.Tab)(34)).OrderBy(Function(s) s))
         Assert.All(aTxt.Skip(1), Sub(s) Assert.Equal(43, s.Split(ControlChars.Tab).Length))
 

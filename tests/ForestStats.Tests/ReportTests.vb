@@ -63,6 +63,25 @@ Public Class ReportTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' A timber tree's gross volume comes from the same standing-tree formula as on a normal stand,
+    ''' where TreesCalc holds it times the tree count: here for the default and the Scribner formula.
+    ''' </summary>
+    <Fact>
+    Public Sub TimberTreesGetTheStandingTreeVolumeOfEachFormula()
+        SaveInventory(oIO, True, {"RO", 18, 32, "V:100;", 1})
+        SaveInventory(oIO, False, {"RO", 18, 32, "1", 1})
+        For Each iFormula As Integer In {1, 2}
+            Dim drUnits As DataRow = oIO.UnitOfMeasureRead().Rows(0)
+            drUnits("FormulaCode") = iFormula
+            Assert.Equal("", oIO.UnitOfMeasureSave(drUnits))
+
+            Assert.True(oIO.ReportExtract())
+
+            Assert.Equal(CDbl(Scalar("select Volume / TreeCount from TreesCalc")), CDbl(Scalar("select Volume from TreesCalcTimber")), 0.01)
+        Next
+    End Sub
+
     <Fact>
     Public Sub TimberReportShowsTheSplitVolumesByClass()
         SaveInventory(oIO, True, {"WO", 16, 32, "V:60;S:40", 2}, {"RO", 18, 32, "V:100;", 1})

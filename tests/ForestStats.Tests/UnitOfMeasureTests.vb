@@ -52,6 +52,14 @@ Public Class UnitOfMeasureTests
     End Sub
 
     <Fact>
+    Public Sub TheTitleIsThePlainNameWhenTheDatabaseCannotBeOpened()
+        File.Delete("ForestStats.db")
+        Directory.CreateDirectory("ForestStats.db")
+
+        Assert.Equal("ForestStats", New MainIO().UnitOfMeasureTitle())
+    End Sub
+
+    <Fact>
     Public Sub SavingAFormulaChangesTheTitleAndKeepsMetric()
         Dim drUnits As DataRow = New MainIO().UnitOfMeasureRead().Rows(0)
         drUnits("Metric") = True
