@@ -21,6 +21,7 @@ Partial Public Class MainIO
         tmpCmd.Connection = oRemoteConn
 200:    oCmd.CommandText = "select * from Stands order by Created"
         Dim oReader = oCmd.ExecuteReader
+        Dim oReader2 As SQLiteDataReader = Nothing
         Dim sqlLocalUpdate As New SortedList
         Dim sqlLocalInsert As New SortedList
         Dim sqlLocalUpdateCtr = 1
@@ -28,7 +29,7 @@ Partial Public Class MainIO
 210:    If oReader.HasRows = True Then
             Do While oReader.Read()
 220:            tmpCmd.CommandText = "select * from Stands where Created = '" & Replace(oReader!Created & "", "'", "''") & "'"
-                Dim oReader2 = tmpCmd.ExecuteReader
+                oReader2 = tmpCmd.ExecuteReader
 230:            If oReader2.HasRows = False Then
                     ' Despite its name, sqlLocalInsert is executed on oRemoteConn, so this inserts
                     ' the local-only row remotely.
@@ -61,7 +62,7 @@ Partial Public Class MainIO
 310:    If oReader.HasRows = True Then
             Do While oReader.Read()
 320:            oCmd.CommandText = "select * from Stands where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
-                Dim oreader2 = oCmd.ExecuteReader
+                oreader2 = oCmd.ExecuteReader
 330:            If oreader2.HasRows = False Then
                     ' Rows found only remotely are inserted locally.
                     sqlLocalUpdate.Add(sqlLocalUpdateCtr, QueuedStatement("insert into Stands (Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) values (@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,@p11,@p12)", oReader!Description & "", oReader!Acreage, oReader!ReadingDate & "", oReader!PrismFactor, oReader!Slope, oReader!GPS & "", oReader!Created & "", oReader!LastUpdate & "", oReader!Property & "", oReader!StandingTree, oReader!Name & "", oReader!PracticeID, oReader!PracticeYear & ""))
@@ -87,11 +88,15 @@ Partial Public Class MainIO
 520:            RemoteCmd.ExecuteNonQuery()
             End Using
         Next
+        tmpCmd.Dispose()
 999:    Return iCount
 
 ' iCount counts queued statements, not affected rows. On any error -1 is returned, and statements
 ' already executed are not undone.
-bye:    MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
+bye:    If Not oReader Is Nothing Then oReader.Close()
+        If Not oReader2 Is Nothing Then oReader2.Close()
+        If Not tmpCmd Is Nothing Then tmpCmd.Dispose()
+        MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
         Return -1
     End Function
     ''' <summary>
@@ -106,6 +111,7 @@ bye:    MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
         tmpCmd.Connection = oRemoteConn
 130:    oCmd.CommandText = "select * from Plots order by Created"
         Dim oReader = oCmd.ExecuteReader
+        Dim oReader2 As SQLiteDataReader = Nothing
         Dim sqlLocalUpdate As New SortedList
         Dim sqlLocalInsert As New SortedList
         Dim sqlLocalUpdateCtr = 1
@@ -114,7 +120,7 @@ bye:    MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
 200:    If oReader.HasRows = True Then
             Do While oReader.Read()
 210:            tmpCmd.CommandText = "select * from Plots where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
-                Dim oreader2 = tmpCmd.ExecuteReader
+                oreader2 = tmpCmd.ExecuteReader
 220:            If oreader2.HasRows = False Then
                     sqlLocalInsert.Add(sqlLocalInsertCtr, QueuedStatement("insert into Plots (Notes,Stand,Created,LastUpdate) values (@p0,@p1,@p2,@p3)", oReader!Notes & "", oReader!Stand & "", oReader!Created & "", oReader!LastUpdate & ""))
                     sqlLocalInsertCtr = sqlLocalInsertCtr + 1
@@ -141,7 +147,7 @@ bye:    MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
 310:    If oReader.HasRows = True Then
             Do While oReader.Read()
 320:            oCmd.CommandText = "select * from Plots where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
-                Dim oreader2 = oCmd.ExecuteReader
+                oreader2 = oCmd.ExecuteReader
 330:            If oreader2.HasRows = False Then
                     sqlLocalUpdate.Add(sqlLocalUpdateCtr, QueuedStatement("insert into Plots (Notes,Stand,Created,LastUpdate) values (@p0,@p1,@p2,@p3)", oReader!Notes & "", oReader!Stand & "", oReader!Created & "", oReader!LastUpdate & ""))
                     sqlLocalUpdateCtr = sqlLocalUpdateCtr + 1
@@ -163,8 +169,12 @@ bye:    MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
 520:            RemoteCmd.ExecuteNonQuery()
             End Using
         Next
+        tmpCmd.Dispose()
 999:    Return iCount
-bye:    MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
+bye:    If Not oReader Is Nothing Then oReader.Close()
+        If Not oReader2 Is Nothing Then oReader2.Close()
+        If Not tmpCmd Is Nothing Then tmpCmd.Dispose()
+        MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
         Return -1
     End Function
 

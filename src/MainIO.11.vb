@@ -93,6 +93,8 @@ Partial Public Class MainIO
 
 Cleanup:
 
+        If Not LocalReader Is Nothing Then LocalReader.Close()
+        If Not RemoteReader Is Nothing Then RemoteReader.Close()
         oCmd.Parameters.Clear()
         ' Erl reports the last numbered label reached, so keep the labels when moving steps.
         MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)

@@ -326,6 +326,8 @@ ErrorHandler:
         ' message stays local: callers only get an empty SortedList, the same result a non-.xml
         ' path or a failed connection gives.
         sError = "Error (" & Err.Erl & "): " & Err.Description
+        If Not r Is Nothing Then r.Close()
+        CloseConnection()
         Return New SortedList
     End Function
     ''' <summary>

@@ -223,6 +223,8 @@ PropertiesDelete_Error:
         Exit Sub
 
 PropertiesSubDelete_Error:
+        ' The caller reports the failure instead of success.
+        Err.Raise(Err.Number, Err.Source, Err.Description)
 
     End Sub
 
@@ -272,36 +274,39 @@ PropertiesSubDelete_Error:
             oCmd.Parameters.Clear()
             Dim drRow As DataRow
 
-            If dr.HasRows Then
-                Do While dr.Read
-                    drRow = dtResults.NewRow
+            Try
+                If dr.HasRows Then
+                    Do While dr.Read
+                        drRow = dtResults.NewRow
 
-                    drRow("Description") = dr("Description")
-                    drRow("Acreage") = dr("Acreage")
-                    drRow("ReadingDate") = dr("ReadingDate")
-                    drRow("PrismFactor") = dr("PrismFactor")
-                    drRow("Slope") = dr("Slope")
-                    drRow("GPS") = dr("GPS")
-                    drRow("Created") = dr("Created")
-                    drRow("LastUpdate") = dr("LastUpdate")
-                    drRow("Property") = dr("Property")
-                    ' Any nonzero stored value reads as True.
-                    If dr("StandingTree") = 0 Then
-                        drRow("StandingTree") = False
-                    Else
-                        drRow("StandingTree") = True
-                    End If
-                    drRow("Name") = dr("Name")
-                    drRow("PracticeID") = dr("PracticeID")
-                    drRow("PracticeYear") = dr("PracticeYear")
+                        drRow("Description") = dr("Description")
+                        drRow("Acreage") = dr("Acreage")
+                        drRow("ReadingDate") = dr("ReadingDate")
+                        drRow("PrismFactor") = dr("PrismFactor")
+                        drRow("Slope") = dr("Slope")
+                        drRow("GPS") = dr("GPS")
+                        drRow("Created") = dr("Created")
+                        drRow("LastUpdate") = dr("LastUpdate")
+                        drRow("Property") = dr("Property")
+                        ' Any nonzero stored value reads as True.
+                        If dr("StandingTree") = 0 Then
+                            drRow("StandingTree") = False
+                        Else
+                            drRow("StandingTree") = True
+                        End If
+                        drRow("Name") = dr("Name")
+                        drRow("PracticeID") = dr("PracticeID")
+                        drRow("PracticeYear") = dr("PracticeYear")
 
-                    dtResults.Rows.Add(drRow)
+                        dtResults.Rows.Add(drRow)
 
-                Loop
-            End If
+                    Loop
+                End If
+            Finally
+                dr.Close()
+            End Try
 
             StandsRead = dtResults
-            dr.Close()
         Else
             StandsRead = Nothing
         End If
@@ -518,6 +523,7 @@ StandsDelete_Error:
         Exit Sub
 
 StandsSubDelete_Error:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
 
     End Sub
 

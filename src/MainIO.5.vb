@@ -426,26 +426,29 @@ PROC_ERR:
             reader = oCmd.ExecuteReader()
 
             ' loop
-            While reader.Read()
+            Try
+                While reader.Read()
 
-                ' calc avg
-                Dim dia As Decimal
+                    ' calc avg
+                    Dim dia As Decimal
 
-                dia = reader("DBH") * reader("TreeCount")
-                ' A group whose sum is 0 makes this Decimal division throw.
-                dia = dia / row("SumQty")
+                    dia = reader("DBH") * reader("TreeCount")
+                    ' A group whose sum is 0 makes this Decimal division throw.
+                    dia = dia / row("SumQty")
 
-                ' save the sql to a sortedlist
-                sl.Add(count, "update TreesCalc set AveDiameterBySpecies = " & Trim(Str(dia)) & _
-                      " where Created = '" & reader("Created") & "' and TreeID = " & reader("TreeID"))
+                    ' save the sql to a sortedlist
+                    sl.Add(count, "update TreesCalc set AveDiameterBySpecies = " & Trim(Str(dia)) & _
+                          " where Created = '" & reader("Created") & "' and TreeID = " & reader("TreeID"))
 
-                ' set counter
-                count = count + 1
+                    ' set counter
+                    count = count + 1
 
-            End While
+                End While
+            Finally
 
-            ' close
-            reader.Close()
+                ' close
+                reader.Close()
+            End Try
 
         Next
 
@@ -548,27 +551,30 @@ PROC_ERR:
             reader = oCmd.ExecuteReader()
 
             ' loop
-            While reader.Read()
+            Try
+                While reader.Read()
 
-                ' calc avg
-                Dim dia As Decimal
+                    ' calc avg
+                    Dim dia As Decimal
 
-                dia = reader("DBH") * reader("TreeCount")
-                ' A class whose sum is 0 makes this division throw, and with no handler the
-                ' exception reaches the caller.
-                dia = dia / row("SumQty")
+                    dia = reader("DBH") * reader("TreeCount")
+                    ' A class whose sum is 0 makes this division throw, and with no handler the
+                    ' exception reaches the caller.
+                    dia = dia / row("SumQty")
 
-                ' save the sql to a sortedlist
-                sl.Add(count, "update TreesCalc set AveDiameterByClass = " & Trim(Str(dia)) & _
-                      " where Created = '" & reader("Created") & "' and TreeID = " & reader("TreeID"))
+                    ' save the sql to a sortedlist
+                    sl.Add(count, "update TreesCalc set AveDiameterByClass = " & Trim(Str(dia)) & _
+                          " where Created = '" & reader("Created") & "' and TreeID = " & reader("TreeID"))
 
-                ' set counter
-                count = count + 1
+                    ' set counter
+                    count = count + 1
 
-            End While
+                End While
+            Finally
 
-            ' close
-            reader.Close()
+                ' close
+                reader.Close()
+            End Try
 
         Next
 

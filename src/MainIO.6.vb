@@ -67,20 +67,23 @@ Partial Public Class MainIO
             oCmd.Parameters.AddWithValue("@ClassID", oRow("ClassID"))
             oCmd.Parameters.AddWithValue("@SpeciesCode", oRow("SpeciesCode"))
             oRS = oCmd.ExecuteReader()
-            While oRS.Read
-                IPercent = oRS("DBH") * oRS("TreeCount")
-                ' A SumQty of zero or null makes this throw, and the exception ends the function
-                ' with nothing written.
-                IPercent = IPercent / oRow("SumQty")
-                ' Str always uses a period as the decimal separator whatever the user's culture,
-                ' and Trim drops the leading space it gives positive numbers.
-                oSl.Add(Cnt, "update TreesCalc set AveDiameterByClassSpecies = " & Trim(Str(IPercent)) & " where Created = @Created and TreeID = @TreeID")
-                ' Appending "" turns Created into a string, with a null becoming an empty string.
-                oSlCreated.Add(Cnt, oRS("Created") & "")
-                oSlTreeID.Add(Cnt, oRS("TreeID"))
-                Cnt = Cnt + 1
-            End While
-            oRS.Close()
+            Try
+                While oRS.Read
+                    IPercent = oRS("DBH") * oRS("TreeCount")
+                    ' A SumQty of zero or null makes this throw, and the exception ends the function
+                    ' with nothing written.
+                    IPercent = IPercent / oRow("SumQty")
+                    ' Str always uses a period as the decimal separator whatever the user's culture,
+                    ' and Trim drops the leading space it gives positive numbers.
+                    oSl.Add(Cnt, "update TreesCalc set AveDiameterByClassSpecies = " & Trim(Str(IPercent)) & " where Created = @Created and TreeID = @TreeID")
+                    ' Appending "" turns Created into a string, with a null becoming an empty string.
+                    oSlCreated.Add(Cnt, oRS("Created") & "")
+                    oSlTreeID.Add(Cnt, oRS("TreeID"))
+                    Cnt = Cnt + 1
+                End While
+            Finally
+                oRS.Close()
+            End Try
         Next
         oCmd.Parameters.Clear()
 
@@ -252,15 +255,13 @@ Partial Public Class MainIO
                       "group by a.Created, a.TreeID order by a.Created, a.TreeID"
         Dim oRS As SQLiteDataReader = oCmd.ExecuteReader()
         While oRS.Read
-            ' This replaces the shared oCmd. After any row is read, later methods use the last
-            ' command created here, not the one that ran the select.
-            oCmd = New SQLiteCommand
-            oCmd.Connection = oConn
-            oCmd.CommandText = "update TreesCalcTimber set TreeVolume = " & Trim(Str(oRS("VolumeSum"))) & " where Created = @Created and TreeID = @TreeID"
-            oCmd.Parameters.AddWithValue("@Created", oRS("Created") & "")
-            oCmd.Parameters.AddWithValue("@TreeID", oRS("TreeID"))
-            oCmd.ExecuteNonQuery()
-            oCmd.Parameters.Clear()
+            ' Each update gets its own command, disposed once run; the shared oCmd keeps the select.
+            Using oCmdUp As New SQLiteCommand(oConn)
+                oCmdUp.CommandText = "update TreesCalcTimber set TreeVolume = " & Trim(Str(oRS("VolumeSum"))) & " where Created = @Created and TreeID = @TreeID"
+                oCmdUp.Parameters.AddWithValue("@Created", oRS("Created") & "")
+                oCmdUp.Parameters.AddWithValue("@TreeID", oRS("TreeID"))
+                oCmdUp.ExecuteNonQuery()
+            End Using
         End While
         oRS.Close()
         GC.Collect()

@@ -236,6 +236,7 @@ VolumeCalcExit:
         Dim dActualUOMLength As Decimal
 110:    Dim bLength16Ft As Boolean = True
         Dim dtLength16Ft As DataTable
+        Dim drRec As SQLiteDataReader = Nothing
 
 100:    On Error GoTo UserDefinedVolumeCalcExit
         '   Read 16ft preference
@@ -267,8 +268,6 @@ VolumeCalcExit:
             dLengthDivisor = dLengthDivisor * 0.5
 
             '   Get the closest DBH <= iDBH
-            Dim drRec As SQLiteDataReader
-
 310:        oCmd.CommandText = "select max(DBH) from UnitOfMeasureUserDefined where DBH <= " & Trim(Str(iDBH)) & " and StandingTree = 1"
             drRec = oCmd.ExecuteReader
             If Not drRec.Read() Then
@@ -302,8 +301,6 @@ VolumeCalcExit:
             drRec.Close()
         Else
             '   Get the closest DBH <= iDBH
-            Dim drRec As SQLiteDataReader
-
 400:        oCmd.CommandText = "select max(DBH) from UnitOfMeasureUserDefined where DBH <= " & Trim(Str(iDBH)) & " and StandingTree = 0"
             drRec = oCmd.ExecuteReader
             If Not drRec.Read() Then
@@ -338,6 +335,8 @@ VolumeCalcExit:
         End If
 
 UserDefinedVolumeCalcExit:
+        '   Close the reader of a lookup that found nothing
+        If Not drRec Is Nothing Then drRec.Close()
 
 999:    UserDefinedVolumeCalc = dGrossVolume
 

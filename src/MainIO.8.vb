@@ -476,13 +476,13 @@ ErrHandler:
             ' compared.
             sLocalVer = Trim(drdVersion("Version"))
         Else
-            Exit Function
+            GoTo 900
         End If
         If drdVersionRemote.HasRows Then
             drdVersionRemote.Read()
             sRemoteVer = Trim(drdVersionRemote("Version"))
         Else
-            Exit Function
+            GoTo 900
         End If
 
 320:    If StrComp(sLocalVer, sRemoteVer, vbTextCompare) = 0 Then

@@ -180,6 +180,8 @@ Partial Public Class MainIO
 
 ' An error returns -1 even when some queued statements have already run. Nothing here undoes them.
 CheckError:
+        If Not oLocalRS Is Nothing Then oLocalRS.Close()
+        If Not oRemoteRS Is Nothing Then oRemoteRS.Close()
         MsgBox("Error (" & Str(Erl) & "): " & Err.Description)
         Return -1
 
@@ -306,6 +308,8 @@ CheckError:
         Return iSyncCount
 
 CheckError:
+        If Not oLocalRS Is Nothing Then oLocalRS.Close()
+        If Not oRemoteRS Is Nothing Then oRemoteRS.Close()
         MsgBox("Error (" & Str(Erl) & "): " & Err.Description)
         Return -1
 
