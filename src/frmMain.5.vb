@@ -223,11 +223,11 @@ Partial Public Class frmMain
             grdLandOwners.Visible = False
         Else
             ' The grid highlight is dropped first. The stored selection is then found again by
-            ' Created among the visible rows and reloaded.
+            ' Created among all its rows, in view or not, and reloaded.
             iRow = grdLandOwners.CurrentRowIndex
             grdLandOwners.UnSelect(iRow)
             If IsDate(dtLOSelect) Then
-                For iCntr = 0 To grdLandOwners.VisibleRowCount - 1
+                For iCntr = 0 To dtLandOwners.Rows.Count - 1
                     If dtLOSelect = grdLandOwners.Item(iCntr, 8) Then
                         grdLandOwners.CurrentRowIndex = iCntr
                         grdLandOwners.Select(iCntr)

@@ -89,10 +89,10 @@ Partial Public Class frmMain
             Dim FormerRow As Integer = grdProperties.CurrentRowIndex
             grdProperties.UnSelect(FormerRow)
             If IsDate(dtPropSelect) Then
-                For i As Integer = 0 To grdProperties.VisibleRowCount - 1
-                    ' Column 7 holds the hidden Created value, used as the row key; only rows
-                    ' counted by VisibleRowCount are searched, and with no match the fields keep
-                    ' the values set by PropertyInitial.
+                For i As Integer = 0 To dtProperties.Rows.Count - 1
+                    ' Column 7 holds the hidden Created value, used as the row key; every row is
+                    ' searched, not only those in view, and with no match the fields keep the
+                    ' values set by PropertyInitial.
                     If dtPropSelect = grdProperties.Item(i, 7) Then
                         grdProperties.CurrentRowIndex = i
                         grdProperties.Select(i)
@@ -683,7 +683,7 @@ L0:
             Dim FormerRow As Integer = grdStands.CurrentRowIndex
             grdStands.UnSelect(FormerRow)
             If IsDate(dtStandSelect) Then
-                For i As Integer = 0 To grdStands.VisibleRowCount - 1
+                For i As Integer = 0 To dtStands.Rows.Count - 1
                     If dtStandSelect = grdStands.Item(i, 7) Then
                         grdStands.CurrentRowIndex = i
                         grdStands.Select(i)

@@ -598,7 +598,7 @@ StandSaveErr:
 
             If IsDate(dtPlotSelect) Then
                 'Visually selects the row in the grid and updates fields based on selected plot
-                For intRow As Integer = 0 To grdPlots.VisibleRowCount - 1
+                For intRow As Integer = 0 To dtPlots.Rows.Count - 1
                     ' Column 2 of the plots grid must hold the plot's Created timestamp.
                     If dtPlotSelect = grdPlots.Item(intRow, 2) Then
                         grdPlots.CurrentRowIndex = intRow

@@ -62,10 +62,10 @@ Partial Public Class frmMain
     ' clears all the fields on the trees screen
     Private Sub TreeReset()
         If pnlTrees.Controls.Count > 0 Then
-            ' Controls are removed from the end so the indices of the ones still to remove do not
-            ' shift.
+            ' Controls are disposed, which also removes them, from the end so the indices of the
+            ' ones still to remove do not shift.
             For i As Integer = pnlTrees.Controls.Count - 1 To 0 Step -1
-                pnlTrees.Controls.Remove(pnlTrees.Controls.Item(i))
+                pnlTrees.Controls.Item(i).Dispose()
             Next i
         End If
         ' These are the start values for the first row. iRow = 0 makes the next TreesAddColumn
@@ -550,6 +550,8 @@ NoInstance:
         End If
     End Sub
     Private Sub txtTreeTenYear_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTreeTenYear.KeyPress
+        bChange = True
+
         If Asc(e.KeyChar) = 13 Then
             Dim txtboxclicked As System.Windows.Forms.TextBox
             txtboxclicked = sender
@@ -579,6 +581,8 @@ NoInstance:
         ' Rows are shifted from the bottom up so each source row is read before it is overwritten.
         ' Example: with four rows and Insert clicked on the second (iMyRow = 1), the added row
         ' makes iRow = 5, and the loop copies zero-based rows 3 to 4, 2 to 3 and 1 to 2.
+        ' A copied Split class must not open the split dialog, so the populate flag is set meanwhile.
+        bTreePopulate = True
         For iIndex = iRow - 1 To iMyRow + 1 Step -1
             iPlace = (iIndex - 1) * 9
             Dim cmbSpeciesFrom As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(iPlace + 1)
@@ -607,6 +611,7 @@ NoInstance:
             txtClassSplitTo.Text = txtClassSplitFrom.Text
 
         Next
+        bTreePopulate = False
         ' The clicked row keeps its species and class, but its measurements are cleared and
         ' quantity goes back to 1. A Split class is reset to the first item because its split text
         ' is cleared below.

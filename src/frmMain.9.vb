@@ -20,7 +20,9 @@ Partial Public Class frmMain
         End If
 
         ' Rows below the removed one are shifted up by copying their values, so only the last
-        ' row's controls need deleting. Offsets 0 and 7 are not copied.
+        ' row's controls need deleting. Offsets 0 and 7 are not copied. As in Insert, the populate
+        ' flag keeps a copied Split class from opening the split dialog.
+        bTreePopulate = True
         For iRowCtr1 As Integer = iRowToRemove + 1 To iRow - 1
             iSubRowMain = iRowCtr1 - 1
             iSubRowMain = iSubRowMain * 9
@@ -48,6 +50,7 @@ Partial Public Class frmMain
             txtTenYearMain.Text = txtTenYearSub.Text
             txtSplitMain.Text = txtSplitSub.Text
         Next
+        bTreePopulate = False
 
         iRow = iRow - 1
         iSubRowMain = iRow * 9
@@ -301,13 +304,12 @@ Partial Public Class frmMain
         End If
 
         dtPlots = oIO.PlotsRead(dtStandSelect)
-        ' After adding, this selects the earliest plot created after the current one, with the
-        ' same rule as Next Plot.
-        dtPlotRows = dtPlots.Select("Created > '" & dtPlotSelect.ToString & "'")
+        ' After adding, this selects the latest plot created, which is the one just saved.
+        dtPlotRows = dtPlots.Select()
         If dtPlotRows.Length > 0 Then
             dt = dtPlotRows(0)("Created")
             For iRow = 0 To dtPlotRows.Length - 1
-                If dt > dtPlotRows(iRow)("Created") Then
+                If dt < dtPlotRows(iRow)("Created") Then
                     dt = dtPlotRows(iRow)("Created")
                 End If
             Next iRow

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The main window as a user drives it, once the EULA is accepted: the record menu on the land
-''' owners tab, and the tree rows of a plot with Insert, Remove, Save and the timber class split.
+''' owners tab, and the tree rows of a plot with Insert, Remove, Save, New Plot and the timber
+''' class split.
 ''' </summary>
 Public Class MainWindowTests
     Inherits TestDb
@@ -18,9 +19,13 @@ Public Class MainWindowTests
         GetType(frmMain).GetField(sName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frmWindow, oValue)
     End Sub
 
+    Private Function GetField(sName As String) As Object
+        Return GetType(frmMain).GetField(sName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(frmWindow)
+    End Function
+
     ''' <summary>Opens the trees tab on the one plot of the saved inventory.</summary>
-    Private Sub OpenTreesTab(bTimber As Boolean)
-        SaveInventory(oIO, bTimber)
+    Private Sub OpenTreesTab(bTimber As Boolean, ParamArray oTrees()() As Object)
+        SaveInventory(oIO, bTimber, oTrees)
         frmWindow.chkPropTimber.Checked = bTimber
         SetField("bChange", False)
         SetField("dtPlotSelect", CDate(Scalar("select Created from Plots")))
@@ -73,10 +78,61 @@ Public Class MainWindowTests
         Assert.Equal({"RO", "16", "32", "2"}, {drTree("SpeciesCode"), drTree("DBH"), drTree("Length"), drTree("Quantity")}.Select(Function(o) CStr(o)))
     End Sub
 
+    <Fact>
+    Public Sub TypingOnlyTheTenYearGrowthCountsAsAChange()
+        OpenTreesTab(False)
+        CallPrivate(TreeRows()(6), "OnKeyPress", New KeyPressEventArgs("3"c))
+        Assert.True(GetField("bChange"))
+    End Sub
+
+    <Fact>
+    Public Sub ReloadingTheTreesDisposesTheRowsItTakesAway()
+        OpenTreesTab(False)
+        Dim oOldRow As Control = TreeRows()(1)
+        CallPrivate(frmWindow, "TreesReset")
+        Assert.True(oOldRow.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub InsertAndRemoveThatMoveASplitRowOpenNoSplitDialog()
+        OpenTreesTab(True, New Object() {"RO", 16, 32, "P:50;S:50;", 1})
+
+        CType(TreeRows()(0), Button).PerformClick()
+        Assert.Empty(Application.OpenForms.OfType(Of frmTreeClassSplit)())
+
+        CType(TreeRows()(7), Button).PerformClick()
+        Assert.Empty(Application.OpenForms.OfType(Of frmTreeClassSplit)())
+    End Sub
+
+    <Fact>
+    Public Sub NewPlotOnTheTreesTabLoadsTheNewPlotThoughTheGridShowsOnlyOneRow()
+        SaveInventory(oIO, False)
+        Dim dtStand As Date = CDate(Scalar("select Created from Stands"))
+        Dim dtFirst As Date = CDate(Scalar("select Created from Plots"))
+        ' A second plot, so the first is not the latest; plots are keyed by their save second.
+        Threading.Thread.Sleep(1000)
+        Dim drPlot As DataRow = oIO.PlotsRead(dtStand).NewRow
+        drPlot("Notes") = "Plot 2" : drPlot("Stand") = dtStand : drPlot("Created") = #1/1/1900# : drPlot("LastUpdate") = Now
+        Assert.Equal("", oIO.PlotsSave(drPlot))
+        SetField("dtStandSelect", dtStand)
+        frmWindow.itmScrnPlots.Enabled = True
+        frmWindow.tabMain.SelectedIndex = 4
+        ' The plots grid shows one row, so the new plot will lie below its visible rows.
+        frmWindow.grdPlots.Height = 60
+        SetField("dtPlotSelect", dtFirst)
+        frmWindow.itmReset.PerformClick()
+        frmWindow.tabMain.SelectedIndex = 5
+        Threading.Thread.Sleep(1000)
+
+        frmWindow.btnTreeNewPlot.PerformClick()
+
+        Assert.Equal("Plot 3", frmWindow.txtTreesPlot.Text)
+    End Sub
+
     ''' <summary>Chooses Split as the first row's class and returns the dialog that opened.</summary>
     Private Function OpenSplitDialog() As frmTreeClassSplit
         CType(TreeRows()(4), ComboBox).SelectedItem = "Split"
-        Return GetType(frmMain).GetField("frmTreeClassSplit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(frmWindow)
+        Return GetField("frmTreeClassSplit")
     End Function
 
     Private Sub SetShares(frmSplit As frmTreeClassSplit, ParamArray aShares() As Integer)
