@@ -125,7 +125,7 @@ Partial Public Class frmMain
             txtPropLastUpdate.Visible = False
             itmDelete.Visible = False
             itmCancel.Visible = False
-            btnPropStand.Visible = True
+            btnPropStand.Visible = False
             chkPropTimber.Enabled = True
         End If
 
@@ -594,6 +594,7 @@ L0:
             txtPropState.Visible = False
             cmbPropStates.Visible = True
             cmbPropStates.Items.Clear()
+            lstPropUSA.Items.Clear()
             Dim sel As Integer = 0
             For i = 0 To sl.Count - 1
                 cmbPropStates.Items.Add(sl.GetKey(i))

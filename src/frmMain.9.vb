@@ -86,12 +86,12 @@ Partial Public Class frmMain
 
         TreesSaveRtn = False
 
+        dtSave = dtTrees.Copy()
         For iRowCtr = dtTrees.Rows.Count - 1 To 0 Step -1
             dtTrees.Rows.RemoveAt(iRowCtr)
         Next
 
         bError = False
-        dtSave = dtTrees
         For iRowCtr = 0 To iRow - 1
             iSubRowMain = iRowCtr * 9
             cmbSpecMain = CType(pnlTrees.Controls(iSubRowMain + 1), ComboBox)
@@ -406,9 +406,10 @@ Partial Public Class frmMain
 
         frmBrowser = New WebBrowser
         ' Passing True opens the site in a new browser window. This WebBrowser is never added to a
-        ' form.
+        ' form, so it is disposed once it has passed the address on.
         frmBrowser.Navigate("http://www.vendorsite.example", True)
         frmBrowser.Show()
+        frmBrowser.Dispose()
     End Sub
 
     ''' <summary>
