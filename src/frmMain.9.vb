@@ -20,7 +20,9 @@ Partial Public Class frmMain
         End If
 
         ' Rows below the removed one are shifted up by copying their values, so only the last
-        ' row's controls need deleting. Offsets 0 and 7 are not copied.
+        ' row's controls need deleting. Offsets 0 and 7 are not copied. As in Insert, the populate
+        ' flag keeps a copied Split class from opening the split dialog.
+        bTreePopulate = True
         For iRowCtr1 As Integer = iRowToRemove + 1 To iRow - 1
             iSubRowMain = iRowCtr1 - 1
             iSubRowMain = iSubRowMain * 9
@@ -48,6 +50,7 @@ Partial Public Class frmMain
             txtTenYearMain.Text = txtTenYearSub.Text
             txtSplitMain.Text = txtSplitSub.Text
         Next
+        bTreePopulate = False
 
         iRow = iRow - 1
         iSubRowMain = iRow * 9
@@ -83,12 +86,12 @@ Partial Public Class frmMain
 
         TreesSaveRtn = False
 
+        dtSave = dtTrees.Copy()
         For iRowCtr = dtTrees.Rows.Count - 1 To 0 Step -1
             dtTrees.Rows.RemoveAt(iRowCtr)
         Next
 
         bError = False
-        dtSave = dtTrees
         For iRowCtr = 0 To iRow - 1
             iSubRowMain = iRowCtr * 9
             cmbSpecMain = CType(pnlTrees.Controls(iSubRowMain + 1), ComboBox)
@@ -301,13 +304,12 @@ Partial Public Class frmMain
         End If
 
         dtPlots = oIO.PlotsRead(dtStandSelect)
-        ' After adding, this selects the earliest plot created after the current one, with the
-        ' same rule as Next Plot.
-        dtPlotRows = dtPlots.Select("Created > '" & dtPlotSelect.ToString & "'")
+        ' After adding, this selects the latest plot created, which is the one just saved.
+        dtPlotRows = dtPlots.Select()
         If dtPlotRows.Length > 0 Then
             dt = dtPlotRows(0)("Created")
             For iRow = 0 To dtPlotRows.Length - 1
-                If dt > dtPlotRows(iRow)("Created") Then
+                If dt < dtPlotRows(iRow)("Created") Then
                     dt = dtPlotRows(iRow)("Created")
                 End If
             Next iRow
@@ -404,9 +406,10 @@ Partial Public Class frmMain
 
         frmBrowser = New WebBrowser
         ' Passing True opens the site in a new browser window. This WebBrowser is never added to a
-        ' form.
+        ' form, so it is disposed once it has passed the address on.
         frmBrowser.Navigate("http://www.vendorsite.example", True)
         frmBrowser.Show()
+        frmBrowser.Dispose()
     End Sub
 
     ''' <summary>
