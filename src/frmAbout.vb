@@ -58,14 +58,17 @@ Public Class frmAbout
 
     Private Sub btnContactUs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContactUs.Click
         Dim browser As New System.Windows.Forms.WebBrowser
-        ' True opens the page in a new browser window; the control is never added to a form.
+        ' True opens the page in a new browser window; the control is never added to a form, so
+        ' it is disposed once the window is asked for.
         browser.Navigate("http://www.vendor.example/ContactUs.aspx", True)
         browser.Show()
+        browser.Dispose()
     End Sub
 
     Private Sub btnWebsite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWebsite.Click
         Dim browser As New System.Windows.Forms.WebBrowser
         browser.Navigate("http://www.vendor.example", True)
         browser.Show()
+        browser.Dispose()
     End Sub
 End Class

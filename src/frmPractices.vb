@@ -144,8 +144,9 @@ Public Class frmPractices
             End If
 
             Dim strSave As String = oIO.PracticesSave(drPractices)
-            ' The reset happens only on success, so a failed save keeps what the user typed.
-            If Len(strSave) = 0 Then PracticesReset()
+            ' The reset happens only on success, so a failed save keeps what the user typed. A new
+            ' row that failed to save leaves the table, so a retry does not add it twice.
+            If Len(strSave) = 0 Then PracticesReset() Else drPractices.RejectChanges()
             Return strSave
         End If
     End Function
@@ -167,7 +168,10 @@ Public Class frmPractices
     Private Sub itmCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmCancel.Click
         If bChange = True Then
             Dim intMsgbox As Integer = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If intMsgbox = MsgBoxResult.No Then
+            ' Yes saves as the Save item does: the form resets on success and keeps the input if
+            ' the save fails. No discards the edit.
+            If intMsgbox = MsgBoxResult.Yes Then
+                itmSave_Click(sender, e)
                 Exit Sub
             End If
         End If

@@ -39,7 +39,7 @@ Public Class frmSurveyor
                 cmbStates.Items.Add(SL.GetKey(icnt))    'Load the States DDL
                 ' lstUSA is kept in step with cmbStates by index, and
                 ' cmbStates_SelectedIndexChanged reads the same index to choose the labels.
-                lstUSA.Items.Add(SL(SL.GetKey(icnt)))   '1:   State, 2=Province
+                lstUSA.Items.Add(SL(SL.GetKey(icnt)))   '1: State, 0: Province
                 If StrComp(SL.GetKey(icnt), txtState.Text, CompareMethod.Text) = 0 Then
                     iSel = icnt
                 End If
@@ -187,7 +187,7 @@ Public Class frmSurveyor
         bChange = True
         Dim bUSA As Boolean
         Dim iIndex As Integer = cmbStates.SelectedIndex
-        bUSA = CBool(lstUSA.Items(iIndex))     '1:   State, 2=Province
+        bUSA = CBool(lstUSA.Items(iIndex))     '1: State, 0: Province
 
         If bUSA Then
             lblState.Text = "State:"

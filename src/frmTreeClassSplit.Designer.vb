@@ -46,6 +46,7 @@ Partial Class frmTreeClassSplit
         'frmTreeClassSplit
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.AutoScroll = True
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(180, Byte), Integer), CType(CType(70, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(446, 371)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow

@@ -52,7 +52,8 @@ Public Class frmTreeClassSplit
         dt = (oIO.TreeClassesRead)
 
         'Assign a default that will total 100%
-        iMax = 100 / iClasses
+        ' With no timber class there are no shares, and no division by zero.
+        If iClasses > 0 Then iMax = 100 / iClasses
         ' For example, 3 classes give 100 / 3 = 33.3, which rounds to 33, so the last class gets
         ' 100 - 66 = 34. This only totals 100 if iClasses equals the number of rows whose Timber
         ' flag is true.
@@ -132,10 +133,9 @@ Public Class frmTreeClassSplit
         Dim cmb As Windows.Forms.ComboBox
         Dim lbl As Windows.Forms.Label
 
-        ' A split with no ';', such as an empty string, is not parsed. The default even shares are
-        ' sent straight to the parent instead.
-        If InStr(sPassedSplit, ";") = 0 Then
-            Call SaveRtn()
+        ' A split with no ':', such as an empty string, keeps the default even shares on screen;
+        ' nothing reaches the parent until Save. A single "class:percent" pair is parsed.
+        If InStr(sPassedSplit, ":") = 0 Then
             Exit Sub
         End If
 

@@ -152,7 +152,7 @@ Public Class frmTreeClasses
             drTreeClasses.Item("Description") = txtDescription.Text
             drTreeClasses.Item("DeductionPercentage") = cmbDeduction.Text
             drTreeClasses.Item("Timber") = bTimber
-            drTreeClasses.AcceptChanges()
+            drTreeClasses.EndEdit()
         End If
 
         ' The ID from before the edit is passed, and it is empty for a new class. An empty reply
@@ -161,7 +161,10 @@ Public Class frmTreeClasses
         If Len(sMsg) = 0 Then
             ' The reset reloads the table through oIO and clears the selection.
             Call TreeClassesReset()
-
+        Else
+            ' A failed save takes the new or edited row back out of the table, so a retry is not
+            ' refused as a class already present.
+            drTreeClasses.RejectChanges()
         End If
 
         TreeClassesSaveRtn = sMsg
@@ -248,7 +251,12 @@ Public Class frmTreeClasses
 
         If bChange = True Then
             iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iResponse = MsgBoxResult.No Then Exit Sub
+            ' Yes saves as the Save item does: the form resets on success and keeps the input if
+            ' the save fails. No discards the edits.
+            If iResponse = MsgBoxResult.Yes Then
+                Call itmSave_Click(sender, e)
+                Exit Sub
+            End If
         End If
 
         Call TreeClassesReset()
@@ -361,6 +369,12 @@ Public Class frmTreeClasses
     Private Sub cmbDeduction_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbDeduction.TextChanged
         Call cmbTextChanged(sender)
 
+    End Sub
+
+    ' Any edit, including text set by code, marks the entries as unsaved; the loaders clear the
+    ' flag after filling the boxes.
+    Private Sub Entry_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtClassID.TextChanged, txtDescription.TextChanged, cmbDeduction.TextChanged, chkTimber.CheckedChanged
+        bChange = True
     End Sub
 
 End Class

@@ -119,9 +119,11 @@ Public Class frmUnitOfMeasure
         Dim iAns As Integer
         If bChange Then
             iAns = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            ' 6 is the Yes answer.
+            ' 6 is the Yes answer. SaveRtn closes the form once the save succeeds; a failed save
+            ' keeps it open.
             If iAns = 6 Then
                 Call SaveRtn()
+                Exit Sub
             End If
         End If
         Call CallCloseForm()
@@ -150,10 +152,10 @@ L0:     ' New instance of the form is required
 #End Region
 
     ''' <summary>
-    ''' The settings are reloaded from storage every time this form gains focus, so unsaved edits
-    ''' are replaced and the change flag is cleared.
+    ''' The settings are reloaded from storage when this form gains focus, such as on coming back
+    ''' from the user-defined window, unless there are unsaved edits to keep.
     ''' </summary>
     Private Sub frmUnitOfMeasure_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        UnitOfMeasureReset()
+        If Not bChange Then UnitOfMeasureReset()
     End Sub
 End Class

@@ -71,6 +71,21 @@ Public Class FormTests
         Assert.True(oIO.TreeClassesTimberList().ContainsKey("X"))
     End Sub
 
+    ''' <summary>The database refuses the first save; the retry stores the class.</summary>
+    <Fact>
+    Public Sub TreeClassesScreenSavesANewClassOnTheRetryAfterAFailedSave()
+        Dim frm As New frmTreeClasses
+        frm.Show()
+        frm.txtClassID.Text = "X"
+        frm.txtDescription.Text = "Export log"
+        Scalar("create trigger Refuse before insert on TreeClasses begin select raise(abort, 'refused'); end")
+        Assert.NotEqual("", frm.TreeClassesSaveRtn())
+        Scalar("drop trigger Refuse")
+
+        Assert.Equal("", frm.TreeClassesSaveRtn())
+        Assert.Equal(1L, Scalar("select count(*) from TreeClasses where ClassID = 'X'"))
+    End Sub
+
     <Fact>
     Public Sub LicensingShowsTheEulaDateAndAboutShowsTheDatabaseVersion()
         Dim sAccepted As String = New MainIO().EULAAccept()

@@ -124,4 +124,26 @@ Public Class MainWindowTests
         Assert.True(frmSplit.Visible)
     End Sub
 
+    ''' <summary>
+    ''' The dialog sends nothing before Save, shows a stored split into one class, and opens when
+    ''' no class is a timber class. Entering the class field reopens it on the same row.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSplitDialogKeepsTheRowsSplitUntilSaveAndOpensWithoutTimberClasses()
+        OpenTreesTab(True)
+        OpenSplitDialog().itmClose.PerformClick()
+        Assert.Equal("", TreeRows()(8).Text)
+
+        TreeRows()(8).Text = "S:100"
+        CallPrivate(frmWindow, "cmbClass_Enter", TreeRows()(4), EventArgs.Empty)
+        Dim frmSplit As frmTreeClassSplit = OpenSplitDialog()
+        Assert.Equal({"0%", "100%", "0%"}, {frmSplit.Controls(1).Text, frmSplit.Controls(3).Text, frmSplit.Controls(5).Text})
+        frmSplit.itmClose.PerformClick()
+        Assert.Equal("S:100", TreeRows()(8).Text)
+
+        Scalar("update TreeClasses set Timber = 0")
+        CallPrivate(frmWindow, "cmbClass_Enter", TreeRows()(4), EventArgs.Empty)
+        Assert.Equal(2, OpenSplitDialog().Controls.Count)
+    End Sub
+
 End Class

@@ -52,7 +52,7 @@ Public Class UnitOfMeasureTests
     End Sub
 
     <Fact>
-    Public Sub SavingAFormulaChangesTheTitleAndKeepsMetric()
+    Public Sub AFormulaChosenBeforeTheWindowIsActivatedAgainIsSavedWithTheTitleAndMetricKept()
         Dim drUnits As DataRow = New MainIO().UnitOfMeasureRead().Rows(0)
         drUnits("Metric") = True
         Assert.Equal("", New MainIO().UnitOfMeasureSave(drUnits))
@@ -60,6 +60,8 @@ Public Class UnitOfMeasureTests
         frmUnits.Show()
 
         frmUnits.lstFormula.SelectedIndex = 4
+        ' The window is activated again, as on coming back from the user-defined window.
+        CallPrivate(frmUnits, "frmUnitOfMeasure_Activated", Nothing, EventArgs.Empty)
         CallPrivate(frmUnits, "itmSave_Click", Nothing, EventArgs.Empty)
 
         Assert.Equal("ForestStats - Scribner Sampling using Mesavage & Girard (12-ft Logs)", New MainIO().UnitOfMeasureTitle())
