@@ -136,7 +136,7 @@ Public Class frmSpecies
             drSpecies.Item("Code") = txtCode.Text
             drSpecies.Item("Description") = txtDescription.Text
             drSpecies.Item("TaperFactor") = iTaperFactor
-            drSpecies.AcceptChanges()
+            drSpecies.EndEdit()
         End If
 
         ' The code from before the edit is passed, and it is empty for a new species. An empty
@@ -145,7 +145,10 @@ Public Class frmSpecies
         If Len(sMsg) = 0 Then
             ' The reset reloads the table through oIO and clears the selection.
             Call SpeciesReset()
-
+        Else
+            ' A failed save takes the new or edited row back out of the table, so a retry is not
+            ' refused as a species already present.
+            drSpecies.RejectChanges()
         End If
 
         SpeciesSaveRtn = sMsg
@@ -230,7 +233,12 @@ Public Class frmSpecies
 
         If bChange = True Then
             iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iResponse = MsgBoxResult.No Then Exit Sub
+            ' Yes saves as the Save item does: the form resets on success and keeps the input if
+            ' the save fails. No discards the edits.
+            If iResponse = MsgBoxResult.Yes Then
+                Call itmSave_Click(sender, e)
+                Exit Sub
+            End If
         End If
 
         Call SpeciesReset()
