@@ -229,8 +229,11 @@ Partial Public Class frmMain
             If IsDate(dtLOSelect) Then
                 For iCntr = 0 To dtLandOwners.Rows.Count - 1
                     If dtLOSelect = grdLandOwners.Item(iCntr, 8) Then
-                        grdLandOwners.CurrentRowIndex = iCntr
-                        grdLandOwners.Select(iCntr)
+                        ' A grid that has no window yet, such as one never shown, cannot take a current row.
+                        If grdLandOwners.IsHandleCreated Then
+                            grdLandOwners.CurrentRowIndex = iCntr
+                            grdLandOwners.Select(iCntr)
+                        End If
                         LandOwnerReset()
                         Exit For
                     End If

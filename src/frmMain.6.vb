@@ -94,8 +94,11 @@ Partial Public Class frmMain
                     ' searched, not only those in view, and with no match the fields keep the
                     ' values set by PropertyInitial.
                     If dtPropSelect = grdProperties.Item(i, 7) Then
-                        grdProperties.CurrentRowIndex = i
-                        grdProperties.Select(i)
+                        ' A grid that has no window yet, such as one never shown, cannot take a current row.
+                        If grdProperties.IsHandleCreated Then
+                            grdProperties.CurrentRowIndex = i
+                            grdProperties.Select(i)
+                        End If
                         Call PropertyReset()
                         Exit For
                     End If
@@ -686,8 +689,11 @@ L0:
             If IsDate(dtStandSelect) Then
                 For i As Integer = 0 To dtStands.Rows.Count - 1
                     If dtStandSelect = grdStands.Item(i, 7) Then
-                        grdStands.CurrentRowIndex = i
-                        grdStands.Select(i)
+                        ' A grid that has no window yet, such as one never shown, cannot take a current row.
+                        If grdStands.IsHandleCreated Then
+                            grdStands.CurrentRowIndex = i
+                            grdStands.Select(i)
+                        End If
                         Call StandReset()
                         Exit For
                     End If

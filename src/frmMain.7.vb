@@ -601,8 +601,11 @@ StandSaveErr:
                 For intRow As Integer = 0 To dtPlots.Rows.Count - 1
                     ' Column 2 of the plots grid must hold the plot's Created timestamp.
                     If dtPlotSelect = grdPlots.Item(intRow, 2) Then
-                        grdPlots.CurrentRowIndex = intRow
-                        grdPlots.Select(intRow)
+                        ' A grid that has no window yet, such as one never shown, cannot take a current row.
+                        If grdPlots.IsHandleCreated Then
+                            grdPlots.CurrentRowIndex = intRow
+                            grdPlots.Select(intRow)
+                        End If
                         PlotReset()
                         Exit For
                     End If
