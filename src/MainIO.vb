@@ -507,24 +507,24 @@ Err_Trap:
     Public Function StatesList() As SortedList
         'read the states list
         Dim slState As New SortedList
-        Dim sData As SQLiteDataReader
+        Dim oData As SQLiteDataReader
         'make connection
         If EstablishConnection() = True Then
             'read table
             oCmd.Connection = oConn
             oCmd.CommandText = "select * from States order by Abbreviation, USA"
-            sData = oCmd.ExecuteReader
+            oData = oCmd.ExecuteReader
             'get the rows
-            Using (sData)
-                Do While sData.Read
+            Using (oData)
+                Do While oData.Read
                     ' SortedList.Add throws on a duplicate key, so each Abbreviation must appear
                     ' once in States. The value is the raw USA column. If the connection fails,
                     ' the list comes back empty, not Nothing.
-                    slState.Add(sData.Item("Abbreviation"), sData.Item("USA"))
+                    slState.Add(oData.Item("Abbreviation"), oData.Item("USA"))
                 Loop
             End Using
             'close reader
-            sData.Close()
+            oData.Close()
         End If
         'return values
         StatesList = slState
