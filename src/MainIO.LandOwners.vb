@@ -167,10 +167,10 @@ ErrorHandler:
 110:
         Dim nPos As Integer
         Dim bUSA As Boolean
-        Dim sCheck1 As String
-        Dim sCheck2 As String
-        Dim sCheck3 As String
-        Dim sCheck4 As String
+        Dim sPostal As String
+        Dim sDash As String
+        Dim sPostal4 As String
+        Dim sPostalCode As String
         Dim sError As String = ""
         Dim dtNow As DateTime
 
@@ -205,10 +205,10 @@ ErrorHandler:
                     GoTo EndProcessing
                 End If
             ElseIf Len(Trim(drLandOwners("PostalCode"))) = 10 Then
-                sCheck1 = Mid(Trim(drLandOwners("PostalCode")), 1, 5)
-                sCheck2 = Mid(Trim(drLandOwners("PostalCode")), 6, 1)
-                sCheck3 = Mid(Trim(drLandOwners("PostalCode")), 7, 4)
-                If sCheck2 <> "-" Or IsNumeric(sCheck1) = False Or IsNumeric(sCheck3) = False Then
+                sPostal = Mid(Trim(drLandOwners("PostalCode")), 1, 5)
+                sDash = Mid(Trim(drLandOwners("PostalCode")), 6, 1)
+                sPostal4 = Mid(Trim(drLandOwners("PostalCode")), 7, 4)
+                If sDash <> "-" Or IsNumeric(sPostal) = False Or IsNumeric(sPostal4) = False Then
                     sError = "Error during save: Please verify postal code is entered correctly"
                     GoTo EndProcessing
                 Else
@@ -221,10 +221,10 @@ ErrorHandler:
 
         drLandOwners("PostalCode") = Trim(UCase(drLandOwners("PostalCode")))
         If Len(drLandOwners("PostalCode")) = 7 Then
-            sCheck4 = Trim(drLandOwners("PostalCode"))
-            nPos = InStr(sCheck4, " ")
+            sPostalCode = Trim(drLandOwners("PostalCode"))
+            nPos = InStr(sPostalCode, " ")
             If nPos = 4 Then
-                nPos = InStrRev(sCheck4, " ")
+                nPos = InStrRev(sPostalCode, " ")
                 If nPos = 4 Then
                     If IsNumeric(Mid(drLandOwners("PostalCode"), 1, 1)) = False And IsNumeric(Mid(drLandOwners("PostalCode"), 2, 1)) = True And IsNumeric(Mid(drLandOwners("PostalCode"), 3, 1)) = False And IsNumeric(Mid(drLandOwners("PostalCode"), 5, 1)) = True And IsNumeric(Mid(drLandOwners("PostalCode"), 6, 1)) = False And IsNumeric(Mid(drLandOwners("PostalCode"), 7, 1)) = True Then
                         GoTo Skip1
@@ -363,7 +363,7 @@ ErrorHandler:
 
 100:    On Error GoTo ErrorHandler
 
-        Dim bError As Boolean = False
+        Dim bCreated As Boolean = False
         Dim bFound As Boolean
         Dim drRow As DataRow
         Dim dtNow As DateTime
@@ -431,7 +431,7 @@ ErrorHandler:
                     drRow("LastUpdate") = Now
 
 330:                If Len(Trim(PlotsSave(drRow))) = 0 Then
-                        bError = True
+                        bCreated = True
                     End If
 
                 End If
@@ -441,7 +441,7 @@ ErrorHandler:
 EndProcessing:
 ErrorHandler:
 999:
-        PropertiesTimberCreated = bError
+        PropertiesTimberCreated = bCreated
         Exit Function
 
     End Function
