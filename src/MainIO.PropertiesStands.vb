@@ -324,7 +324,7 @@ PropertiesSubDelete_Error:
 100:
         Dim sMsg As String
 
-        Dim sResult As Integer
+        Dim iStandingTree As Integer
 
 110:
         sMsg = ""
@@ -361,11 +361,11 @@ PropertiesSubDelete_Error:
 300:
         Else
 310:
-            ' sResult only holds 0 or 1 and is placed straight into the SQL text.
+            ' iStandingTree only holds 0 or 1 and is placed straight into the SQL text.
             If CBool(drStands("StandingTree")) Then
-                sResult = 1
+                iStandingTree = 1
             Else
-                sResult = 0
+                iStandingTree = 0
             End If
 
         End If
@@ -401,7 +401,7 @@ PropertiesSubDelete_Error:
                         "(Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property," &
                         "StandingTree,Name,PracticeID,PracticeYear) " & _
                         "values (@Description,@Acreage,@ReadingDate,@PrismFactor,@Slope,@GPS,@Now,@Now,@Property," &
-                        CStr(sResult) & ",@Name,@PracticeID,@PracticeYear)"
+                        CStr(iStandingTree) & ",@Name,@PracticeID,@PracticeYear)"
 
 430:
                 Else
@@ -418,7 +418,7 @@ PropertiesSubDelete_Error:
                         "GPS = @GPS, " & _
                         "LastUpdate = @Now, " & _
                         "Property = @Property, " & _
-                        "StandingTree = " & CStr(sResult) & ", " & _
+                        "StandingTree = " & CStr(iStandingTree) & ", " & _
                         "Name = @Name, " & _
                         "PracticeID = @PracticeID, " & _
                         "PracticeYear = @PracticeYear " & _
