@@ -51,7 +51,7 @@ Partial Public Class MainIO
         Dim Cnt As Integer
         Cnt = 1
         Dim oRS As SQLiteDataReader
-        Dim IPercent As Decimal
+        Dim dDiameter As Decimal
         Dim oRow As DataRow
         ' Updates are only queued here and run after every reader is closed, so TreesCalc is never
         ' written while a reader over it is open.
@@ -69,13 +69,13 @@ Partial Public Class MainIO
             oRS = oCmd.ExecuteReader()
             Try
                 While oRS.Read
-                    IPercent = oRS("DBH") * oRS("TreeCount")
+                    dDiameter = oRS("DBH") * oRS("TreeCount")
                     ' A SumQty of zero or null makes this throw, and the exception ends the function
                     ' with nothing written.
-                    IPercent = IPercent / oRow("SumQty")
+                    dDiameter = dDiameter / oRow("SumQty")
                     ' Str always uses a period as the decimal separator whatever the user's culture,
                     ' and Trim drops the leading space it gives positive numbers.
-                    oSl.Add(Cnt, "update TreesCalc set AveDiameterByClassSpecies = " & Trim(Str(IPercent)) & " where Created = @Created and TreeID = @TreeID")
+                    oSl.Add(Cnt, "update TreesCalc set AveDiameterByClassSpecies = " & Trim(Str(dDiameter)) & " where Created = @Created and TreeID = @TreeID")
                     ' Appending "" turns Created into a string, with a null becoming an empty string.
                     oSlCreated.Add(Cnt, oRS("Created") & "")
                     oSlTreeID.Add(Cnt, oRS("TreeID"))
@@ -549,11 +549,11 @@ PROC_ERR:
     ''' becomes 14. A negative odd value goes toward zero, so -3 gives -2.
     ''' </summary>
     Private Function CalcTwoInch(ByVal iDBH As Integer) As Integer
-        Dim RT As Integer
-        RT = iDBH Mod 2
+        Dim iRemainder As Integer
+        iRemainder = iDBH Mod 2
         CalcTwoInch = iDBH \ 2
         CalcTwoInch = CalcTwoInch * 2
-        If RT > 0 Then CalcTwoInch = CalcTwoInch + 2
+        If iRemainder > 0 Then CalcTwoInch = CalcTwoInch + 2
     End Function
 
 End Class
