@@ -94,7 +94,6 @@ Partial Public Class MainIO
     Public Function EstablishRemoteConnection(sMDB As String) As Boolean
 
         Dim bReturnValue As Boolean
-        Dim sConnection As String
 
         'check to see if connection already open
         If oRemoteConn.State = ConnectionState.Open Then
@@ -102,9 +101,8 @@ Partial Public Class MainIO
         Else
 
             'make the connection
-            sConnection = sRemoteConnect & sMDB
             Try
-                oRemoteConn.ConnectionString = sConnection
+                oRemoteConn.ConnectionString = sRemoteConnect & sMDB
                 oRemoteConn.Open()
                 bReturnValue = True
             Catch ex As Exception
