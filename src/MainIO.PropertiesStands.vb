@@ -10,8 +10,9 @@ Partial Public Class MainIO
     ''' </summary>
     Public Function PropertiesSave(ByVal drProperties As System.Data.DataRow) As String
 
-        ' Err.Erl reports the numeric labels in the internal error text, so "Internal Error (240)"
-        ' points at the landowner check. Keep the labels with their steps when moving code.
+        ' Err.Erl reports the last numeric label passed in the internal error text, so "Internal
+        ' Error (420)" points at the insert or update step. Keep the labels with their steps when
+        ' moving code.
         On Error GoTo PropertiesSave_Error
 
 100:
