@@ -249,25 +249,25 @@ ErrHandler:
         drExport(42) = "TreeLastUpdate"
 
         'Write header rows
-130:    Dim sCombinded As String = ""
+130:    Dim sCombined As String = ""
         ' The header has 43 columns (indexes 0 to 42). Each data line must fill the same slots in
         ' the same order.
         For lCount = LBound(drExport) To UBound(drExport)
             If bCSV Then
-                sCombinded = sCombinded & """" & drExport(lCount) & """"
+                sCombined = sCombined & """" & drExport(lCount) & """"
             Else
-                sCombinded = sCombinded & drExport(lCount)
+                sCombined = sCombined & drExport(lCount)
             End If
             ' No separator follows the last column.
             If lCount < UBound(drExport) Then
                 If bCSV Then
-                    sCombinded = sCombinded & ","
+                    sCombined = sCombined & ","
                 Else
-                    sCombinded = sCombinded & vbTab
+                    sCombined = sCombined & vbTab
                 End If
             End If
         Next
-        sw.WriteLine(sCombinded)
+        sw.WriteLine(sCombined)
 
         'Walkthrough all tables
         'Get all landowners
@@ -346,24 +346,24 @@ ErrHandler:
                             drExport(42) = dtrTree("LastUpdate")
 
                             'Write line
-345:                        sCombinded = ""
+345:                        sCombined = ""
                             For lCount = LBound(drExport) To UBound(drExport)
                                 ' A quote inside a value is doubled in a CSV field; a tab or line
                                 ' break in a TXT value becomes a space, so each tree stays one line.
                                 If bCSV Then
-                                    sCombinded = sCombinded & """" & Replace(drExport(lCount), """", """""") & """"
+                                    sCombined = sCombined & """" & Replace(drExport(lCount), """", """""") & """"
                                 Else
-                                    sCombinded = sCombinded & Replace(Replace(Replace(drExport(lCount), vbTab, " "), vbCr, " "), vbLf, " ")
+                                    sCombined = sCombined & Replace(Replace(Replace(drExport(lCount), vbTab, " "), vbCr, " "), vbLf, " ")
                                 End If
                                 If lCount < UBound(drExport) Then
                                     If bCSV Then
-                                        sCombinded = sCombinded & ","
+                                        sCombined = sCombined & ","
                                     Else
-                                        sCombinded = sCombinded & vbTab
+                                        sCombined = sCombined & vbTab
                                     End If
                                 End If
                             Next
-                            sw.WriteLine(sCombinded)
+                            sw.WriteLine(sCombined)
 350:                    Next
 360:                Next
 370:            Next
