@@ -75,7 +75,7 @@ Partial Public Class MainIO
                 hshSQL = New SortedList
                 i = 1
 300:
-                For Each oLandowner In dsImport.LandOwners.Rows
+                For Each oLandOwner In dsImport.LandOwners.Rows
 310:
                     ' Created is the match key: a stored row with the same Created value is
                     ' treated as this record, whatever its other fields hold.
@@ -86,7 +86,7 @@ Partial Public Class MainIO
                         r.Read()
                         ' Only an import row whose LastUpdate compares greater than the stored one
                         ' is written. Equal or smaller values are skipped and not counted.
-                        If oLandowner.LastUpdate > r.Item("LastUpdate") Then
+                        If oLandOwner.LastUpdate > r.Item("LastUpdate") Then
 330:
                             hshSQL.Add(i, "Update LandOwners set " & _
                             "Name = '" & EscapeSql(oLandOwner.Name) & "'" & _

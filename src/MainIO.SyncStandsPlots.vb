@@ -62,14 +62,14 @@ Partial Public Class MainIO
 310:    If oReader.HasRows = True Then
             Do While oReader.Read()
 320:            oCmd.CommandText = "select * from Stands where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
-                oreader2 = oCmd.ExecuteReader
-330:            If oreader2.HasRows = False Then
+                oReader2 = oCmd.ExecuteReader
+330:            If oReader2.HasRows = False Then
                     ' Rows found only remotely are inserted locally.
                     sqlLocalUpdate.Add(sqlLocalUpdateCtr, QueuedStatement("insert into Stands (Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) values (@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,@p11,@p12)", oReader!Description & "", oReader!Acreage, oReader!ReadingDate & "", oReader!PrismFactor, oReader!Slope, oReader!GPS & "", oReader!Created & "", oReader!LastUpdate & "", oReader!Property & "", oReader!StandingTree, oReader!Name & "", oReader!PracticeID, oReader!PracticeYear & ""))
                     sqlLocalUpdateCtr = sqlLocalUpdateCtr + 1
                     iCount += 1
                 End If
-399:            oreader2.Close()
+399:            oReader2.Close()
             Loop
         End If
         oReader.Close()
@@ -120,25 +120,25 @@ bye:    If Not oReader Is Nothing Then oReader.Close()
 200:    If oReader.HasRows = True Then
             Do While oReader.Read()
 210:            tmpCmd.CommandText = "select * from Plots where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
-                oreader2 = tmpCmd.ExecuteReader
-220:            If oreader2.HasRows = False Then
+                oReader2 = tmpCmd.ExecuteReader
+220:            If oReader2.HasRows = False Then
                     sqlLocalInsert.Add(sqlLocalInsertCtr, QueuedStatement("insert into Plots (Notes,Stand,Created,LastUpdate) values (@p0,@p1,@p2,@p3)", oReader!Notes & "", oReader!Stand & "", oReader!Created & "", oReader!LastUpdate & ""))
                     sqlLocalInsertCtr = sqlLocalInsertCtr + 1
                     iCount += 1
                 Else
-                    oreader2.Read()
-230:                If CDate(oreader2!LastUpdate) < CDate(oReader!LastUpdate) Then
+                    oReader2.Read()
+230:                If CDate(oReader2!LastUpdate) < CDate(oReader!LastUpdate) Then
                         sqlLocalInsert.Add(sqlLocalInsertCtr, QueuedStatement("Update Plots set Notes = @p0, Stand = @p1, LastUpdate = @p2 where Created = @p3", oReader!Notes & "", oReader!Stand & "", oReader!LastUpdate & "", oReader!Created & ""))
                         sqlLocalInsertCtr = sqlLocalInsertCtr + 1
                         iCount += 1
                     End If
-250:                If CDate(oreader2!LastUpdate) > CDate(oReader!LastUpdate) Then
-                        sqlLocalUpdate.Add(sqlLocalUpdateCtr, QueuedStatement("Update Plots set Notes = @p0, Stand = @p1, LastUpdate = @p2 where Created = @p3", oreader2!Notes & "", oreader2!Stand & "", oreader2!LastUpdate & "", oreader2!Created & ""))
+250:                If CDate(oReader2!LastUpdate) > CDate(oReader!LastUpdate) Then
+                        sqlLocalUpdate.Add(sqlLocalUpdateCtr, QueuedStatement("Update Plots set Notes = @p0, Stand = @p1, LastUpdate = @p2 where Created = @p3", oReader2!Notes & "", oReader2!Stand & "", oReader2!LastUpdate & "", oReader2!Created & ""))
                         sqlLocalUpdateCtr = sqlLocalUpdateCtr + 1
                         iCount += 1
                     End If
                 End If
-299:            oreader2.Close()
+299:            oReader2.Close()
             Loop
         End If
         oReader.Close()
@@ -147,13 +147,13 @@ bye:    If Not oReader Is Nothing Then oReader.Close()
 310:    If oReader.HasRows = True Then
             Do While oReader.Read()
 320:            oCmd.CommandText = "select * from Plots where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
-                oreader2 = oCmd.ExecuteReader
-330:            If oreader2.HasRows = False Then
+                oReader2 = oCmd.ExecuteReader
+330:            If oReader2.HasRows = False Then
                     sqlLocalUpdate.Add(sqlLocalUpdateCtr, QueuedStatement("insert into Plots (Notes,Stand,Created,LastUpdate) values (@p0,@p1,@p2,@p3)", oReader!Notes & "", oReader!Stand & "", oReader!Created & "", oReader!LastUpdate & ""))
                     sqlLocalUpdateCtr = sqlLocalUpdateCtr + 1
                     iCount += 1
                 End If
-399:            oreader2.Close()
+399:            oReader2.Close()
             Loop
         End If
         oReader.Close()
