@@ -198,68 +198,68 @@ ErrHandler:
         dtTrees = New DataTable
 
         'Header rows
-120:    Dim drExport(42) As String
+120:    Dim sExport(42) As String
         'LandOwner
-        drExport(0) = "LandOwnerName"
-        drExport(1) = "LandOwnerAddressLine1"
-        drExport(2) = "LandOwnerAddressLine2"
-        drExport(3) = "LandOwnerCity"
-        drExport(4) = "LandOwnerState"
-        drExport(5) = "LandOwnerPostalCode"
-        drExport(6) = "LandOwnerPhone"
-        drExport(7) = "LandOwnerEmailAddress"
-        drExport(8) = "LandOwnerCreated"
-        drExport(9) = "LandOwnerLastUpdate"
+        sExport(0) = "LandOwnerName"
+        sExport(1) = "LandOwnerAddressLine1"
+        sExport(2) = "LandOwnerAddressLine2"
+        sExport(3) = "LandOwnerCity"
+        sExport(4) = "LandOwnerState"
+        sExport(5) = "LandOwnerPostalCode"
+        sExport(6) = "LandOwnerPhone"
+        sExport(7) = "LandOwnerEmailAddress"
+        sExport(8) = "LandOwnerCreated"
+        sExport(9) = "LandOwnerLastUpdate"
         'Property
-        drExport(10) = "PropertyDescription"
-        drExport(11) = "PropertySection"
-        drExport(12) = "PropertyTownship"
-        drExport(13) = "PropertyCounty"
-        drExport(14) = "PropertyCreated"
-        drExport(15) = "PropertyLastUpdate"
-        drExport(16) = "PropertyRange"
-        drExport(17) = "PropertyState"
-        drExport(18) = "PropertyTimber"
+        sExport(10) = "PropertyDescription"
+        sExport(11) = "PropertySection"
+        sExport(12) = "PropertyTownship"
+        sExport(13) = "PropertyCounty"
+        sExport(14) = "PropertyCreated"
+        sExport(15) = "PropertyLastUpdate"
+        sExport(16) = "PropertyRange"
+        sExport(17) = "PropertyState"
+        sExport(18) = "PropertyTimber"
         'Stand
-        drExport(19) = "StandDescription"
-        drExport(20) = "StandAcreage"
-        drExport(21) = "StandReadingDate"
-        drExport(22) = "StandPrismFactor"
-        drExport(23) = "StandSlope"
-        drExport(24) = "StandGPS"
-        drExport(25) = "StandCreated"
-        drExport(26) = "StandLastUpdate"
-        drExport(27) = "StandStandingTree"
-        drExport(28) = "StandName"
-        drExport(29) = "StandPractice"
-        drExport(30) = "StandPracticeYear"
+        sExport(19) = "StandDescription"
+        sExport(20) = "StandAcreage"
+        sExport(21) = "StandReadingDate"
+        sExport(22) = "StandPrismFactor"
+        sExport(23) = "StandSlope"
+        sExport(24) = "StandGPS"
+        sExport(25) = "StandCreated"
+        sExport(26) = "StandLastUpdate"
+        sExport(27) = "StandStandingTree"
+        sExport(28) = "StandName"
+        sExport(29) = "StandPractice"
+        sExport(30) = "StandPracticeYear"
         'Plot
-        drExport(31) = "PlotNotes"
-        drExport(32) = "PlotCreated"
-        drExport(33) = "PlotLastUpdate"
+        sExport(31) = "PlotNotes"
+        sExport(32) = "PlotCreated"
+        sExport(33) = "PlotLastUpdate"
         'Tree
-        drExport(34) = "TreeSpeciesCode"
-        drExport(35) = "TreeClassID"
-        drExport(36) = "TreeDBH"
-        drExport(37) = "TreeLength"
-        drExport(38) = "TreeTenYear"
-        drExport(39) = "TreeQuantity"
-        drExport(40) = "TreeTaperFactor"
-        drExport(41) = "TreeCreated"
-        drExport(42) = "TreeLastUpdate"
+        sExport(34) = "TreeSpeciesCode"
+        sExport(35) = "TreeClassID"
+        sExport(36) = "TreeDBH"
+        sExport(37) = "TreeLength"
+        sExport(38) = "TreeTenYear"
+        sExport(39) = "TreeQuantity"
+        sExport(40) = "TreeTaperFactor"
+        sExport(41) = "TreeCreated"
+        sExport(42) = "TreeLastUpdate"
 
         'Write header rows
 130:    Dim sCombined As String = ""
         ' The header has 43 columns (indexes 0 to 42). Each data line must fill the same slots in
         ' the same order.
-        For lCount = LBound(drExport) To UBound(drExport)
+        For lCount = LBound(sExport) To UBound(sExport)
             If bCSV Then
-                sCombined = sCombined & """" & drExport(lCount) & """"
+                sCombined = sCombined & """" & sExport(lCount) & """"
             Else
-                sCombined = sCombined & drExport(lCount)
+                sCombined = sCombined & sExport(lCount)
             End If
             ' No separator follows the last column.
-            If lCount < UBound(drExport) Then
+            If lCount < UBound(sExport) Then
                 If bCSV Then
                     sCombined = sCombined & ","
                 Else
@@ -276,86 +276,86 @@ ErrHandler:
         For Each dtrLandOwner In dtLandOwners.Rows
             ' A line is only written inside the tree loop, after every slot from 0 to 42 has been
             ' set for that tree.
-            For lCount = LBound(drExport) To UBound(drExport)
-                drExport(lCount) = ""
+            For lCount = LBound(sExport) To UBound(sExport)
+                sExport(lCount) = ""
             Next
             'LandOwners
-            drExport(0) = dtrLandOwner("Name")
-            drExport(1) = dtrLandOwner("AddressLine1")
-            drExport(2) = dtrLandOwner("AddressLine2")
-            drExport(3) = dtrLandOwner("City")
-            drExport(4) = dtrLandOwner("State")
-            drExport(5) = dtrLandOwner("PostalCode")
-            drExport(6) = dtrLandOwner("Phone")
-            drExport(7) = dtrLandOwner("EmailAddress")
-            drExport(8) = dtrLandOwner("Created")
-            drExport(9) = dtrLandOwner("LastUpdate")
+            sExport(0) = dtrLandOwner("Name")
+            sExport(1) = dtrLandOwner("AddressLine1")
+            sExport(2) = dtrLandOwner("AddressLine2")
+            sExport(3) = dtrLandOwner("City")
+            sExport(4) = dtrLandOwner("State")
+            sExport(5) = dtrLandOwner("PostalCode")
+            sExport(6) = dtrLandOwner("Phone")
+            sExport(7) = dtrLandOwner("EmailAddress")
+            sExport(8) = dtrLandOwner("Created")
+            sExport(9) = dtrLandOwner("LastUpdate")
 
             'Get all Properties
 310:        dtProperties = PropertiesRead(CDate(dtrLandOwner("Created")))
             For Each dtrProperty In dtProperties.Rows
                 'Property
-                drExport(10) = dtrProperty("Description")
-                drExport(11) = dtrProperty("Section")
-                drExport(12) = dtrProperty("Township")
-                drExport(13) = dtrProperty("County")
-                drExport(14) = dtrProperty("Created")
-                drExport(15) = dtrProperty("LastUpdate")
-                drExport(16) = dtrProperty("Range")
-                drExport(17) = dtrProperty("State")
-                drExport(18) = dtrProperty("Timber")
+                sExport(10) = dtrProperty("Description")
+                sExport(11) = dtrProperty("Section")
+                sExport(12) = dtrProperty("Township")
+                sExport(13) = dtrProperty("County")
+                sExport(14) = dtrProperty("Created")
+                sExport(15) = dtrProperty("LastUpdate")
+                sExport(16) = dtrProperty("Range")
+                sExport(17) = dtrProperty("State")
+                sExport(18) = dtrProperty("Timber")
 
                 'Get all Stands
 320:            dtStands = StandsRead(CDate(dtrProperty("Created")))
                 For Each dtrStand In dtStands.Rows
                     sPractice = PracticesReadByPracticeID(CInt((dtrStand("PracticeID"))))
                     'Stand
-                    drExport(19) = dtrStand("Description")
-                    drExport(20) = dtrStand("Acreage")
-                    drExport(21) = dtrStand("ReadingDate")
-                    drExport(22) = dtrStand("PrismFactor")
-                    drExport(23) = dtrStand("Slope")
-                    drExport(24) = dtrStand("GPS")
-                    drExport(25) = dtrStand("Created")
-                    drExport(26) = dtrStand("LastUpdate")
-                    drExport(27) = dtrStand("StandingTree")
-                    drExport(28) = dtrStand("Name")
-                    drExport(29) = sPractice
-                    drExport(30) = dtrStand("PracticeYear")
+                    sExport(19) = dtrStand("Description")
+                    sExport(20) = dtrStand("Acreage")
+                    sExport(21) = dtrStand("ReadingDate")
+                    sExport(22) = dtrStand("PrismFactor")
+                    sExport(23) = dtrStand("Slope")
+                    sExport(24) = dtrStand("GPS")
+                    sExport(25) = dtrStand("Created")
+                    sExport(26) = dtrStand("LastUpdate")
+                    sExport(27) = dtrStand("StandingTree")
+                    sExport(28) = dtrStand("Name")
+                    sExport(29) = sPractice
+                    sExport(30) = dtrStand("PracticeYear")
 
                     'Get all Plots
 330:                dtPlots = PlotsRead(CDate(dtrStand("Created")))
                     For Each dtrPlot In dtPlots.Rows
                         'Plot
-                        drExport(31) = dtrPlot("Notes")
-                        drExport(32) = dtrPlot("Created")
-                        drExport(33) = dtrPlot("LastUpdate")
+                        sExport(31) = dtrPlot("Notes")
+                        sExport(32) = dtrPlot("Created")
+                        sExport(33) = dtrPlot("LastUpdate")
 
                         'Get all Trees
 340:                    dtTrees = TreesRead(CDate(dtrPlot("Created")))
                         For Each dtrTree In dtTrees.Rows
                             'Tree
-                            drExport(34) = dtrTree("SpeciesCode")
-                            drExport(35) = dtrTree("ClassID")
-                            drExport(36) = dtrTree("DBH")
-                            drExport(37) = dtrTree("Length")
-                            drExport(38) = dtrTree("TenYear")
-                            drExport(39) = dtrTree("Quantity")
-                            drExport(40) = dtrTree("TaperFactor")
-                            drExport(41) = dtrTree("Created")
-                            drExport(42) = dtrTree("LastUpdate")
+                            sExport(34) = dtrTree("SpeciesCode")
+                            sExport(35) = dtrTree("ClassID")
+                            sExport(36) = dtrTree("DBH")
+                            sExport(37) = dtrTree("Length")
+                            sExport(38) = dtrTree("TenYear")
+                            sExport(39) = dtrTree("Quantity")
+                            sExport(40) = dtrTree("TaperFactor")
+                            sExport(41) = dtrTree("Created")
+                            sExport(42) = dtrTree("LastUpdate")
 
                             'Write line
 345:                        sCombined = ""
-                            For lCount = LBound(drExport) To UBound(drExport)
+                            For lCount = LBound(sExport) To UBound(sExport)
                                 ' A quote inside a value is doubled in a CSV field; a tab or line
                                 ' break in a TXT value becomes a space, so each tree stays one line.
                                 If bCSV Then
-                                    sCombined = sCombined & """" & Replace(drExport(lCount), """", """""") & """"
+                                    sCombined = sCombined & """" & Replace(sExport(lCount), """", """""") & """"
                                 Else
-                                    sCombined = sCombined & Replace(Replace(Replace(drExport(lCount), vbTab, " "), vbCr, " "), vbLf, " ")
+                                    sCombined = sCombined & Replace(Replace(Replace(sExport(lCount), vbTab, " "), vbCr, " "), vbLf, " ")
                                 End If
-                                If lCount < UBound(drExport) Then
+                                If lCount < UBound(sExport) Then
                                     If bCSV Then
                                         sCombined = sCombined & ","
                                     Else
@@ -400,7 +400,7 @@ ErrHandler:
 
         ' SortedList orders its keys alphabetically, so enumerating the result gives LandOwner,
         ' Plot, Property, Stand, Tree, not the order the steps ran.
-        Dim iReturn As New SortedList
+        Dim slReturn As New SortedList
         Dim sExt As String
 
         iLandOwners = 0
@@ -420,21 +420,21 @@ ErrHandler:
 130:        If Not SyncCheckVersion() Then CloseRemoteConnection() : Return New SortedList
 
             'begin with LandOwners
-200:        iReturn.Add("LandOwner", SyncLandOwner())
+200:        slReturn.Add("LandOwner", SyncLandOwner())
             'Properties
-210:        iReturn.Add("Property", SyncProperty())
+210:        slReturn.Add("Property", SyncProperty())
             'Stands
-220:        iReturn.Add("Stand", SyncStand())
+220:        slReturn.Add("Stand", SyncStand())
             'Plots
-230:        iReturn.Add("Plot", SyncPlot())
+230:        slReturn.Add("Plot", SyncPlot())
             'Trees
-240:        iReturn.Add("Tree", SyncTree())
+240:        slReturn.Add("Tree", SyncTree())
             'Close connections
 300:        CloseConnection()
             ' The local connection is only closed here on the success path.
             CloseRemoteConnection()
 
-999:        Return iReturn
+999:        Return slReturn
         End If
 
 ErrHandler:
@@ -448,7 +448,7 @@ ErrHandler:
     ''' </summary>
     Private Function SyncCheckVersion() As Boolean
         On Error GoTo ErrHandler
-100:    Dim dcmdLocal As SQLiteCommand
+100:    Dim dcmdRemote As SQLiteCommand
         Dim sError As String
         Dim sLocalVer As String
         Dim drdVersion As SQLiteDataReader
@@ -458,16 +458,16 @@ ErrHandler:
         SyncCheckVersion = False
 110:    oCmd.Connection = oConn
 
-120:    dcmdLocal = New SQLiteCommand
-        ' Despite its name, dcmdLocal runs against the remote connection, while oCmd queries the
+120:    dcmdRemote = New SQLiteCommand
+        ' dcmdRemote runs against the remote connection, while oCmd queries the
         ' local one.
-        dcmdLocal.Connection = oRemoteConn
+        dcmdRemote.Connection = oRemoteConn
 
 130:    oCmd.CommandText = "SELECT Version From Version where Updated = (select max(Updated) from Version)"
         drdVersion = oCmd.ExecuteReader
 
-200:    dcmdLocal.CommandText = "SELECT Version From Version where Updated = (select max(Updated) from Version)"
-        drdVersionRemote = dcmdLocal.ExecuteReader
+200:    dcmdRemote.CommandText = "SELECT Version From Version where Updated = (select max(Updated) from Version)"
+        drdVersionRemote = dcmdRemote.ExecuteReader
 
 300:
 310:    If drdVersion.HasRows Then
@@ -494,7 +494,7 @@ ErrHandler:
         drdVersion = Nothing
 910:    drdVersionRemote.Close()
         drdVersionRemote = Nothing
-        dcmdLocal = Nothing
+        dcmdRemote = Nothing
 
         Exit Function
 
