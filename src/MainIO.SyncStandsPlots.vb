@@ -17,32 +17,32 @@ Partial Public Class MainIO
 100:    Dim counter As Integer
         Dim iCount As Integer = 0
 110:    oCmd.Connection = oConn
-120:    Dim tmpCmd As New SQLiteCommand
-        tmpCmd.Connection = oRemoteConn
+120:    Dim oRemoteCmd As New SQLiteCommand
+        oRemoteCmd.Connection = oRemoteConn
 200:    oCmd.CommandText = "select * from Stands order by Created"
         Dim oReader = oCmd.ExecuteReader
         Dim oReader2 As SQLiteDataReader = Nothing
         Dim sqlLocalUpdate As New SortedList
-        Dim sqlLocalInsert As New SortedList
+        Dim sqlRemoteUpdate As New SortedList
         Dim sqlLocalUpdateCtr = 1
-        Dim sqlLocalInsertCtr = 1
+        Dim sqlRemoteUpdateCtr = 1
 210:    If oReader.HasRows = True Then
             Do While oReader.Read()
-220:            tmpCmd.CommandText = "select * from Stands where Created = '" & Replace(oReader!Created & "", "'", "''") & "'"
-                oReader2 = tmpCmd.ExecuteReader
+220:            oRemoteCmd.CommandText = "select * from Stands where Created = '" & Replace(oReader!Created & "", "'", "''") & "'"
+                oReader2 = oRemoteCmd.ExecuteReader
 230:            If oReader2.HasRows = False Then
-                    ' Despite its name, sqlLocalInsert is executed on oRemoteConn, so this inserts
+                    ' sqlRemoteUpdate is executed on oRemoteConn, so this inserts
                     ' the local-only row remotely.
-                    sqlLocalInsert.Add(sqlLocalInsertCtr, QueuedStatement("insert into Stands (Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) values (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12)", oReader!Description & "", oReader!Acreage, oReader!ReadingDate & "", oReader!PrismFactor, oReader!Slope, oReader!GPS & "", oReader!Created & "", oReader!LastUpdate & "", oReader!Property & "", oReader!StandingTree, oReader!Name & "", oReader!PracticeID, oReader!PracticeYear & ""))
-                    sqlLocalInsertCtr = sqlLocalInsertCtr + 1
+                    sqlRemoteUpdate.Add(sqlRemoteUpdateCtr, QueuedStatement("insert into Stands (Description,Acreage,ReadingDate,PrismFactor,Slope,GPS,Created,LastUpdate,Property,StandingTree,Name,PracticeID,PracticeYear) values (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12)", oReader!Description & "", oReader!Acreage, oReader!ReadingDate & "", oReader!PrismFactor, oReader!Slope, oReader!GPS & "", oReader!Created & "", oReader!LastUpdate & "", oReader!Property & "", oReader!StandingTree, oReader!Name & "", oReader!PracticeID, oReader!PracticeYear & ""))
+                    sqlRemoteUpdateCtr = sqlRemoteUpdateCtr + 1
                     iCount += 1
                 Else
                     oReader2.Read()
 240:                If CDate(oReader2!LastUpdate) < CDate(oReader!LastUpdate) Then
                         ' Local is newer, so this update goes to the remote side. Created is
                         ' passed last because it fills @p12 in the where clause.
-                        sqlLocalInsert.Add(sqlLocalInsertCtr, QueuedStatement("Update Stands set Description = @p0, Acreage = @p1, ReadingDate = @p2, PrismFactor = @p3, Slope = @p4, GPS = @p5, Property = @p6, LastUpdate = @p7, StandingTree = @p8, Name = @p9, PracticeID = @p10, PracticeYear = @p11 where Created = @p12", oReader!Description & "", oReader!Acreage, oReader!ReadingDate & "", oReader!PrismFactor, oReader!Slope, oReader!GPS & "", oReader!Property & "", oReader!LastUpdate & "", oReader!StandingTree, oReader!Name & "", oReader!PracticeID, oReader!PracticeYear & "", oReader!Created & ""))
-                        sqlLocalInsertCtr = sqlLocalInsertCtr + 1
+                        sqlRemoteUpdate.Add(sqlRemoteUpdateCtr, QueuedStatement("Update Stands set Description = @p0, Acreage = @p1, ReadingDate = @p2, PrismFactor = @p3, Slope = @p4, GPS = @p5, Property = @p6, LastUpdate = @p7, StandingTree = @p8, Name = @p9, PracticeID = @p10, PracticeYear = @p11 where Created = @p12", oReader!Description & "", oReader!Acreage, oReader!ReadingDate & "", oReader!PrismFactor, oReader!Slope, oReader!GPS & "", oReader!Property & "", oReader!LastUpdate & "", oReader!StandingTree, oReader!Name & "", oReader!PracticeID, oReader!PracticeYear & "", oReader!Created & ""))
+                        sqlRemoteUpdateCtr = sqlRemoteUpdateCtr + 1
                         iCount += 1
                     End If
 250:                If CDate(oReader2!LastUpdate) > CDate(oReader!LastUpdate) Then
@@ -57,8 +57,8 @@ Partial Public Class MainIO
             Loop
         End If
         oReader.Close()
-300:    tmpCmd.CommandText = "select * from Stands order by Created"
-        oReader = tmpCmd.ExecuteReader
+300:    oRemoteCmd.CommandText = "select * from Stands order by Created"
+        oReader = oRemoteCmd.ExecuteReader
 310:    If oReader.HasRows = True Then
             Do While oReader.Read()
 320:            oCmd.CommandText = "select * from Stands where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
@@ -80,22 +80,22 @@ Partial Public Class MainIO
 420:            cmd.ExecuteNonQuery()
             End Using
         Next
-500:    For counter = 1 To sqlLocalInsertCtr - 1
+500:    For counter = 1 To sqlRemoteUpdateCtr - 1
 510:        Using RemoteCmd As New SQLiteCommand(oRemoteConn)
                 ' Remote writes run after local ones. An error here still leaves the local changes
                 ' applied.
-                BindQueuedStatement(RemoteCmd, sqlLocalInsert.Item(counter))
+                BindQueuedStatement(RemoteCmd, sqlRemoteUpdate.Item(counter))
 520:            RemoteCmd.ExecuteNonQuery()
             End Using
         Next
-        tmpCmd.Dispose()
+        oRemoteCmd.Dispose()
 999:    Return iCount
 
 ' iCount counts queued statements, not affected rows. On any error -1 is returned, and statements
 ' already executed are not undone.
 bye:    If Not oReader Is Nothing Then oReader.Close()
         If Not oReader2 Is Nothing Then oReader2.Close()
-        If Not tmpCmd Is Nothing Then tmpCmd.Dispose()
+        If Not oRemoteCmd Is Nothing Then oRemoteCmd.Dispose()
         MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
         Return -1
     End Function
@@ -107,29 +107,29 @@ bye:    If Not oReader Is Nothing Then oReader.Close()
 100:    Dim counter As Integer
         Dim iCount As Integer = 0
 110:    oCmd.Connection = oConn
-120:    Dim tmpCmd As New SQLiteCommand
-        tmpCmd.Connection = oRemoteConn
+120:    Dim oRemoteCmd As New SQLiteCommand
+        oRemoteCmd.Connection = oRemoteConn
 130:    oCmd.CommandText = "select * from Plots order by Created"
         Dim oReader = oCmd.ExecuteReader
         Dim oReader2 As SQLiteDataReader = Nothing
         Dim sqlLocalUpdate As New SortedList
-        Dim sqlLocalInsert As New SortedList
+        Dim sqlRemoteUpdate As New SortedList
         Dim sqlLocalUpdateCtr = 1
-        Dim sqlLocalInsertCtr = 1
+        Dim sqlRemoteUpdateCtr = 1
 
 200:    If oReader.HasRows = True Then
             Do While oReader.Read()
-210:            tmpCmd.CommandText = "select * from Plots where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
-                oReader2 = tmpCmd.ExecuteReader
+210:            oRemoteCmd.CommandText = "select * from Plots where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
+                oReader2 = oRemoteCmd.ExecuteReader
 220:            If oReader2.HasRows = False Then
-                    sqlLocalInsert.Add(sqlLocalInsertCtr, QueuedStatement("insert into Plots (Notes,Stand,Created,LastUpdate) values (@p0,@p1,@p2,@p3)", oReader!Notes & "", oReader!Stand & "", oReader!Created & "", oReader!LastUpdate & ""))
-                    sqlLocalInsertCtr = sqlLocalInsertCtr + 1
+                    sqlRemoteUpdate.Add(sqlRemoteUpdateCtr, QueuedStatement("insert into Plots (Notes,Stand,Created,LastUpdate) values (@p0,@p1,@p2,@p3)", oReader!Notes & "", oReader!Stand & "", oReader!Created & "", oReader!LastUpdate & ""))
+                    sqlRemoteUpdateCtr = sqlRemoteUpdateCtr + 1
                     iCount += 1
                 Else
                     oReader2.Read()
 230:                If CDate(oReader2!LastUpdate) < CDate(oReader!LastUpdate) Then
-                        sqlLocalInsert.Add(sqlLocalInsertCtr, QueuedStatement("Update Plots set Notes = @p0, Stand = @p1, LastUpdate = @p2 where Created = @p3", oReader!Notes & "", oReader!Stand & "", oReader!LastUpdate & "", oReader!Created & ""))
-                        sqlLocalInsertCtr = sqlLocalInsertCtr + 1
+                        sqlRemoteUpdate.Add(sqlRemoteUpdateCtr, QueuedStatement("Update Plots set Notes = @p0, Stand = @p1, LastUpdate = @p2 where Created = @p3", oReader!Notes & "", oReader!Stand & "", oReader!LastUpdate & "", oReader!Created & ""))
+                        sqlRemoteUpdateCtr = sqlRemoteUpdateCtr + 1
                         iCount += 1
                     End If
 250:                If CDate(oReader2!LastUpdate) > CDate(oReader!LastUpdate) Then
@@ -142,8 +142,8 @@ bye:    If Not oReader Is Nothing Then oReader.Close()
             Loop
         End If
         oReader.Close()
-300:    tmpCmd.CommandText = "select * from Plots order by Created"
-        oReader = tmpCmd.ExecuteReader
+300:    oRemoteCmd.CommandText = "select * from Plots order by Created"
+        oReader = oRemoteCmd.ExecuteReader
 310:    If oReader.HasRows = True Then
             Do While oReader.Read()
 320:            oCmd.CommandText = "select * from Plots where Created = '" & Replace(oReader("Created") & "", "'", "''") & "'"
@@ -163,17 +163,17 @@ bye:    If Not oReader Is Nothing Then oReader.Close()
 420:            cmd.ExecuteNonQuery()
             End Using
         Next
-500:    For counter = 1 To sqlLocalInsertCtr - 1
+500:    For counter = 1 To sqlRemoteUpdateCtr - 1
 510:        Using RemoteCmd As New SQLiteCommand(oRemoteConn)
-                BindQueuedStatement(RemoteCmd, sqlLocalInsert.Item(counter))
+                BindQueuedStatement(RemoteCmd, sqlRemoteUpdate.Item(counter))
 520:            RemoteCmd.ExecuteNonQuery()
             End Using
         Next
-        tmpCmd.Dispose()
+        oRemoteCmd.Dispose()
 999:    Return iCount
 bye:    If Not oReader Is Nothing Then oReader.Close()
         If Not oReader2 Is Nothing Then oReader2.Close()
-        If Not tmpCmd Is Nothing Then tmpCmd.Dispose()
+        If Not oRemoteCmd Is Nothing Then oRemoteCmd.Dispose()
         MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
         Return -1
     End Function
