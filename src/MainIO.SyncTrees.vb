@@ -4,7 +4,7 @@ Partial Public Class MainIO
 
     ''' <summary>
     ''' Compares Trees rows in both databases by Created and TreeID. Commands that write to oConn go
-    ''' to InsertList and those that write to oRemoteConn go to UpdateList. None run until both
+    ''' to LocalList and those that write to oRemoteConn go to RemoteList. None run until both
     ''' scans finish, so each scan sees unchanged tables.
     ''' </summary>
     Private Function SyncTree() As Integer
@@ -15,77 +15,77 @@ Partial Public Class MainIO
 
 100:    Dim iRows As Integer = 0
 110:    oCmd.Connection = oConn
-120:    Dim LocalCmd As New SQLiteCommand
-        LocalCmd.Connection = oRemoteConn
+120:    Dim RemoteCmd As New SQLiteCommand
+        RemoteCmd.Connection = oRemoteConn
 200:    oCmd.CommandText = "select * from Trees order by Created, TreeID"
-        Dim LocalReader, RemoteReader As System.Data.SQLite.SQLiteDataReader
-        RemoteReader = oCmd.ExecuteReader()
-        Dim InsertList As New SortedList
-        Dim UpdateList As New SortedList
+        Dim RemoteReader, LocalReader As System.Data.SQLite.SQLiteDataReader
+        LocalReader = oCmd.ExecuteReader()
+        Dim LocalList As New SortedList
+        Dim RemoteList As New SortedList
         ' Both counters start at 1 and give contiguous list keys, so the final loops run 1 To
         ' count - 1; three queued commands leave a counter at 4.
-        Dim lCount As Integer = 1
+        Dim iRemoteCount As Integer = 1
 
-        Dim iCount As Integer = 1
+        Dim iLocalCount As Integer = 1
         Dim RowNum As Integer
-210:    If RemoteReader.HasRows Then
-            While RemoteReader.Read
-220:            LocalCmd.CommandText = "select * from Trees where Created = @Created and TreeID = @TreeID"
-                LocalCmd.Parameters.Clear()
-                LocalCmd.Parameters.AddWithValue("@Created", TreeText(RemoteReader("Created")))
-                LocalCmd.Parameters.AddWithValue("@TreeID", RemoteReader("TreeID"))
-                LocalReader = LocalCmd.ExecuteReader()
-230:            If Not LocalReader.HasRows Then
-                    UpdateList.Add(lCount, TreeCommand(oRemoteConn, TreeInsertSql, RemoteReader))
-                    lCount += 1
+210:    If LocalReader.HasRows Then
+            While LocalReader.Read
+220:            RemoteCmd.CommandText = "select * from Trees where Created = @Created and TreeID = @TreeID"
+                RemoteCmd.Parameters.Clear()
+                RemoteCmd.Parameters.AddWithValue("@Created", TreeText(LocalReader("Created")))
+                RemoteCmd.Parameters.AddWithValue("@TreeID", LocalReader("TreeID"))
+                RemoteReader = RemoteCmd.ExecuteReader()
+230:            If Not RemoteReader.HasRows Then
+                    RemoteList.Add(iRemoteCount, TreeCommand(oRemoteConn, TreeInsertSql, LocalReader))
+                    iRemoteCount += 1
                     iRows += 1
                 Else
-                    LocalReader.Read()
-240:                If CDate(LocalReader("LastUpdate")) < CDate(RemoteReader("LastUpdate")) Then
-                        UpdateList.Add(lCount, TreeCommand(oRemoteConn, TreeUpdateSql, RemoteReader))
-                        lCount += 1
+                    RemoteReader.Read()
+240:                If CDate(RemoteReader("LastUpdate")) < CDate(LocalReader("LastUpdate")) Then
+                        RemoteList.Add(iRemoteCount, TreeCommand(oRemoteConn, TreeUpdateSql, LocalReader))
+                        iRemoteCount += 1
                         iRows += 1
                     End If
-250:                If CDate(LocalReader("LastUpdate")) > CDate(RemoteReader("LastUpdate")) Then
+250:                If CDate(RemoteReader("LastUpdate")) > CDate(LocalReader("LastUpdate")) Then
                         ' Equal LastUpdate values queue nothing; a newer oRemoteConn row is copied
                         ' back into oConn.
-                        InsertList.Add(iCount, TreeCommand(oConn, TreeUpdateSql, LocalReader))
-                        iCount += 1
+                        LocalList.Add(iLocalCount, TreeCommand(oConn, TreeUpdateSql, RemoteReader))
+                        iLocalCount += 1
                         iRows += 1
                     End If
                 End If
-299:            LocalReader.Close()
-            End While
-        End If
-        RemoteReader.Close()
-
-300:    LocalCmd.Parameters.Clear()
-        LocalCmd.CommandText = "select * from Trees order by Created, TreeID"
-        LocalReader = LocalCmd.ExecuteReader()
-310:    If LocalReader.HasRows Then
-            While LocalReader.Read
-320:            oCmd.CommandText = "select * from Trees where Created = @Created and TreeID = @TreeID"
-                oCmd.Parameters.Clear()
-                oCmd.Parameters.AddWithValue("@Created", TreeText(LocalReader("Created")))
-                oCmd.Parameters.AddWithValue("@TreeID", LocalReader("TreeID"))
-                RemoteReader = oCmd.ExecuteReader()
-330:            If Not RemoteReader.HasRows Then
-                    InsertList.Add(iCount, TreeCommand(oConn, TreeInsertSql, LocalReader))
-                    iCount += 1
-                    iRows += 1
-                End If
-399:            RemoteReader.Close()
+299:            RemoteReader.Close()
             End While
         End If
         LocalReader.Close()
+
+300:    RemoteCmd.Parameters.Clear()
+        RemoteCmd.CommandText = "select * from Trees order by Created, TreeID"
+        RemoteReader = RemoteCmd.ExecuteReader()
+310:    If RemoteReader.HasRows Then
+            While RemoteReader.Read
+320:            oCmd.CommandText = "select * from Trees where Created = @Created and TreeID = @TreeID"
+                oCmd.Parameters.Clear()
+                oCmd.Parameters.AddWithValue("@Created", TreeText(RemoteReader("Created")))
+                oCmd.Parameters.AddWithValue("@TreeID", RemoteReader("TreeID"))
+                LocalReader = oCmd.ExecuteReader()
+330:            If Not LocalReader.HasRows Then
+                    LocalList.Add(iLocalCount, TreeCommand(oConn, TreeInsertSql, RemoteReader))
+                    iLocalCount += 1
+                    iRows += 1
+                End If
+399:            LocalReader.Close()
+            End While
+        End If
+        RemoteReader.Close()
         oCmd.Parameters.Clear()
-400:    For RowNum = 1 To iCount - 1
-410:        Using InsCmd As SQLiteCommand = DirectCast(InsertList(RowNum), SQLiteCommand)
+400:    For RowNum = 1 To iLocalCount - 1
+410:        Using InsCmd As SQLiteCommand = DirectCast(LocalList(RowNum), SQLiteCommand)
 420:            InsCmd.ExecuteNonQuery()
             End Using
         Next
-500:    For RowNum = 1 To lCount - 1
-510:        Using InsCmd As SQLiteCommand = DirectCast(UpdateList(RowNum), SQLiteCommand)
+500:    For RowNum = 1 To iRemoteCount - 1
+510:        Using InsCmd As SQLiteCommand = DirectCast(RemoteList(RowNum), SQLiteCommand)
 520:            InsCmd.ExecuteNonQuery()
             End Using
         Next
@@ -93,8 +93,8 @@ Partial Public Class MainIO
 
 Cleanup:
 
-        If Not LocalReader Is Nothing Then LocalReader.Close()
         If Not RemoteReader Is Nothing Then RemoteReader.Close()
+        If Not LocalReader Is Nothing Then LocalReader.Close()
         oCmd.Parameters.Clear()
         ' Erl reports the last numbered label reached, so keep the labels when moving steps.
         MsgBox("Error (" & Str(Err.Erl) & "): " & Err.Description)
