@@ -19,10 +19,10 @@ Partial Public Class MainIO
         '   Define variables used within this procedure
 
         Dim dPercent, dClassDeduction, dNetVolume, dGrossVolume As Decimal
-        Dim iCommaPos As Integer
+        Dim iDelimiterPos As Integer
         Dim sSplitSpeciesClass() As String
         Dim iTotalPosition As Integer
-        Dim sSpeciesID, sTotal As String
+        Dim sSplitClassID, sTotal As String
         Dim rowTreeClasses() As DataRow
         Dim sError, sDateCreated As String
 
@@ -67,9 +67,9 @@ Partial Public Class MainIO
             dGrossVolume = dGrossVolume + dGrossVolume * dAdjFactor
         End If
 
-300:    iCommaPos = InStr(sClassID, ";")
+300:    iDelimiterPos = InStr(sClassID, ";")
 
-310:    If iCommaPos = 0 Then
+310:    If iDelimiterPos = 0 Then
             dPercent = 1
             dNetVolume = dGrossVolume
 320:        rowTreeClasses = dtTreeClasses.Select("ClassID = '" & sClassID & "'")
@@ -100,16 +100,16 @@ Partial Public Class MainIO
 350:        sSplitSpeciesClass = Split(sClassID, ";")
 
 360:        For iTotalPosition = LBound(sSplitSpeciesClass) To UBound(sSplitSpeciesClass)
-                iCommaPos = InStr(sSplitSpeciesClass(iTotalPosition), ":")
-370:            If iCommaPos > 0 Then
+                iDelimiterPos = InStr(sSplitSpeciesClass(iTotalPosition), ":")
+370:            If iDelimiterPos > 0 Then
                     '   Found a total
-                    sSpeciesID = Mid(sSplitSpeciesClass(iTotalPosition), 1, iCommaPos - 1)
-                    sTotal = Mid(sSplitSpeciesClass(iTotalPosition), iCommaPos + 1)
+                    sSplitClassID = Mid(sSplitSpeciesClass(iTotalPosition), 1, iDelimiterPos - 1)
+                    sTotal = Mid(sSplitSpeciesClass(iTotalPosition), iDelimiterPos + 1)
 
 380:                If IsNumeric(sTotal) Then
                         dPercent = CInt(sTotal)
                         dNetVolume = dGrossVolume * (dPercent / 100)
-                        rowTreeClasses = dtTreeClasses.Select("ClassID = '" & sSpeciesID & "'")
+                        rowTreeClasses = dtTreeClasses.Select("ClassID = '" & sSplitClassID & "'")
                         If rowTreeClasses.Length = 0 Then
                             dClassDeduction = 1
                         Else
@@ -127,7 +127,7 @@ Partial Public Class MainIO
                         dNetVolume = Math.Round(dNetVolume, 2)
 
                         sError = TreesCalcTimberSave(sDateCreated, iTreeID,
-                                                  sSpeciesID, dPercent, dNetVolume)
+                                                  sSplitClassID, dPercent, dNetVolume)
                         If Len(Trim(sError)) > 0 Then
                             bReturnCode = False
                             Exit Function
@@ -516,7 +516,7 @@ LicenseSaveError:
 
         Dim bReportMatch As Boolean
 
-        Dim iFirstCharPos As Integer
+        Dim iLastSlashPos As Integer
         Dim sCurrentDirectory As String
         Dim sReportList() As String = {"Board Feet By Species",
                                        "Board Feet by Species within Class",
@@ -543,40 +543,40 @@ LicenseSaveError:
         Dim slReports As SortedList
         Dim sFiles() As String
         Dim sFile As String
-        Dim iMaxRept, iMaxFile As Integer
+        Dim iRept, iFile As Integer
 
         slReports = New SortedList
 
         '   Default the current directory to the application path
         sCurrentDirectory = Application.ExecutablePath
         '   Establish the position of the last \ or /
-        iFirstCharPos = InStrRev(sCurrentDirectory, "\")
-        If iFirstCharPos = 0 Then
-            iFirstCharPos = InStrRev(sCurrentDirectory, "/")
+        iLastSlashPos = InStrRev(sCurrentDirectory, "\")
+        If iLastSlashPos = 0 Then
+            iLastSlashPos = InStrRev(sCurrentDirectory, "/")
         End If
 
-        If iFirstCharPos = 0 Then
+        If iLastSlashPos = 0 Then
             sCurrentDirectory = ""
         Else
             '   Fix the application to the current folder
-            sCurrentDirectory = Mid(sCurrentDirectory, 1, iFirstCharPos)
+            sCurrentDirectory = Mid(sCurrentDirectory, 1, iLastSlashPos)
         End If
 
         '   Loop through all the reports listed in the sRptList string array
         '       and add into the sortedlist, that is available on screen.
-        For iMaxRept = LBound(sRptList) To UBound(sRptList)
+        For iRept = LBound(sRptList) To UBound(sRptList)
             '   Establish the check file name
-            sCheckFile = sCurrentDirectory & sRptList(iMaxRept) & sRptExt
+            sCheckFile = sCurrentDirectory & sRptList(iRept) & sRptExt
             '   Check the report exists in the physical file system
             If File.Exists(sCheckFile) Then
                 '   It was found in the physical file
                 '       Set the sorted list entry
-                If iMaxRept >= LBound(sReportList) And iMaxRept <= UBound(sReportList) Then
+                If iRept >= LBound(sReportList) And iRept <= UBound(sReportList) Then
                     '   Report within sReportList - add with the appropriate text
-                    slReports.Add(sReportList(iMaxRept), sRptList(iMaxRept))
+                    slReports.Add(sReportList(iRept), sRptList(iRept))
                 Else
                     '   Report not within sReportList - added according to report name
-                    slReports.Add(sRptList(iMaxRept), sRptList(iMaxRept))
+                    slReports.Add(sRptList(iRept), sRptList(iRept))
                 End If
             End If
         Next
@@ -584,9 +584,9 @@ LicenseSaveError:
         '   Retrieve all the *.rpt files within the installation directory
         sFiles = Directory.GetFiles(sCurrentDirectory, "*" & ".rpt")
         '   Loop through all filenames or paths returned
-        For iMaxFile = LBound(sFiles) To UBound(sFiles)
+        For iFile = LBound(sFiles) To UBound(sFiles)
             '   Take the current file path
-            sFileName = sFiles(iMaxFile)
+            sFileName = sFiles(iFile)
             '   Extract the file, except extension
             iPosition = Len(sFileName) - Len(sRptExt) + 1
             sFileName = Mid(sFileName, 1, iPosition - 1)
