@@ -582,7 +582,7 @@ LicenseSaveError:
         Next
 
         '   Retrieve all the *.rpt files within the installation directory
-        sFiles = Directory.GetFiles(sCurrentDirectory, "*" & ".rpt")
+        sFiles = Directory.GetFiles(sCurrentDirectory, "*" & sRptExt)
         '   Loop through all filenames or paths returned
         For iFile = LBound(sFiles) To UBound(sFiles)
             '   Take the current file path
