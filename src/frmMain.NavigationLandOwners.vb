@@ -293,24 +293,24 @@ ErrorHandler:
         grdLandOwners.TableStyles(0).GridColumnStyles(9).Width = 0 'LastUpdate
     End Sub
     Private Sub LandOwnerReset()
-        Dim drSize As DataRow()
+        Dim drFound As DataRow()
         dtLandOwners = oIO.LandOwnersRead
         ' #1/1/1900# means no landowner is selected. Only a later Created date loads a record, and
         ' anything else disables every downstream screen.
         If dtLandOwners.Rows.Count > 0 And IsDate(dtLOSelect) And dtLOSelect > #1/1/1900# Then
             ' If no row matches, the fields keep their current text.
-            drSize = dtLandOwners.Select("Created = '" & dtLOSelect.ToString & "'")
-            If drSize.Length > 0 Then
-                txtLOName.Text = drSize(0).Item("Name")
-                txtLOAddr1.Text = drSize(0).Item("AddressLine1")
-                txtLOAddr2.Text = drSize(0).Item("AddressLine2")
-                txtLOCity.Text = drSize(0).Item("City")
-                txtLOState.Text = drSize(0).Item("State")
-                txtLOPostalCode.Text = drSize(0).Item("PostalCode")
-                txtLOPhone.Text = drSize(0).Item("Phone")
-                txtLOEMail.Text = drSize(0).Item("EmailAddress")
-                txtLOCreated.Text = drSize(0).Item("Created")
-                txtLOLastUpdate.Text = drSize(0).Item("LastUpdate")
+            drFound = dtLandOwners.Select("Created = '" & dtLOSelect.ToString & "'")
+            If drFound.Length > 0 Then
+                txtLOName.Text = drFound(0).Item("Name")
+                txtLOAddr1.Text = drFound(0).Item("AddressLine1")
+                txtLOAddr2.Text = drFound(0).Item("AddressLine2")
+                txtLOCity.Text = drFound(0).Item("City")
+                txtLOState.Text = drFound(0).Item("State")
+                txtLOPostalCode.Text = drFound(0).Item("PostalCode")
+                txtLOPhone.Text = drFound(0).Item("Phone")
+                txtLOEMail.Text = drFound(0).Item("EmailAddress")
+                txtLOCreated.Text = drFound(0).Item("Created")
+                txtLOLastUpdate.Text = drFound(0).Item("LastUpdate")
                 txtLOCreated.Visible = True
                 lblLOCreated.Visible = True
                 lblLOLastUpdate.Visible = True
@@ -383,7 +383,7 @@ ErrorHandler:
     Private Function LandOwnerSaveRtn() As String
         Dim drLandOwners As DataRow
         Dim iIndexOf As Integer
-        Dim drSize As DataRow()
+        Dim drFound As DataRow()
         On Error GoTo ErrorHandler
         txtLOName.Text = Trim(txtLOName.Text)
         txtLOAddr1.Text = Trim(txtLOAddr1.Text)
@@ -455,9 +455,9 @@ ErrorHandler:
         If IsDate(txtLOCreated.Text) Then
             ' The lookup matches on the string form of Created. Rows with equal Created values
             ' can't be told apart, and the first match is used.
-            drSize = dtLandOwners.Select("Created = '" & txtLOCreated.Text & "'")
-            If drSize.Length > 0 Then
-                drLandOwners = drSize(0)
+            drFound = dtLandOwners.Select("Created = '" & txtLOCreated.Text & "'")
+            If drFound.Length > 0 Then
+                drLandOwners = drFound(0)
                 drLandOwners.BeginEdit()
             Else
                 drLandOwners = dtLandOwners.NewRow
@@ -472,7 +472,7 @@ ErrorHandler:
             drLandOwners.Item("Phone") = CStr(txtLOPhone.Text)
             drLandOwners.Item("EmailAddress") = CStr(txtLOEMail.Text)
             drLandOwners.Item("LastUpdate") = Now
-            If drSize.Length > 0 Then
+            If drFound.Length > 0 Then
                 ' AcceptChanges ends the edit and marks the row Unchanged before it is handed to
                 ' LandOwnersSave.
                 drLandOwners.AcceptChanges()

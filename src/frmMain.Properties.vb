@@ -491,13 +491,13 @@ L0:
     End Sub
 
     Private Sub txtPropCreated_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPropCreated.TextChanged
-        Dim l As Boolean = False
+        Dim bChanged As Boolean = False
         ' Child screens are cleared whenever the selection changes or either value is the 1/1/1900
         ' marker; dtPropSelectPrev is updated afterwards so the next change compares against this
         ' one.
-        If dtPropSelect = #1/1/1900# Or dtPropSelectPrev = #1/1/1900# Then l = True
-        If dtPropSelect <> dtPropSelectPrev Then l = True
-        If l = True Then
+        If dtPropSelect = #1/1/1900# Or dtPropSelectPrev = #1/1/1900# Then bChanged = True
+        If dtPropSelect <> dtPropSelectPrev Then bChanged = True
+        If bChanged = True Then
             Call StandInitial()
             Call PlotInitial()
             Call TreeInitial()
@@ -518,8 +518,8 @@ L0:
         Dim i As Integer = cmbPropStates.SelectedIndex
         ' lstPropUSA is filled in step with cmbPropStates, so index i gives the flag for the same
         ' entry; True shows the "State:" label, False "Province:".
-        Dim l As Boolean = lstPropUSA.Items(i)
-        If l = True Then
+        Dim bUSA As Boolean = lstPropUSA.Items(i)
+        If bUSA = True Then
             lblPropState.Text = "State:"
         Else
             lblPropState.Text = "Province:"

@@ -416,15 +416,15 @@ StandSaveErr:
     End Sub
 
     Private Sub PopulatePrismFactor()
-        Dim dtPrism As New SortedList
+        Dim slPrism As New SortedList
 
-        dtPrism = oIO.PrismsList
+        slPrism = oIO.PrismsList
 
         cmbPrismFactor.Items.Clear()
-        For intRow As Integer = 0 To dtPrism.Count - 1
+        For intRow As Integer = 0 To slPrism.Count - 1
             ' SortedList keys come out in ascending order, so the combo lists values from smallest
             ' to largest.
-            cmbPrismFactor.Items.Add(dtPrism.GetKey(intRow))
+            cmbPrismFactor.Items.Add(slPrism.GetKey(intRow))
         Next
         ' Setting index 0 throws if the list is empty, so at least one prism factor must exist.
         ' The same holds for slopes below.
@@ -433,13 +433,13 @@ StandSaveErr:
     End Sub
 
     Private Sub PopulateSlope()
-        Dim dtSlope As New SortedList
+        Dim slSlope As New SortedList
 
-        dtSlope = oIO.SlopesList
+        slSlope = oIO.SlopesList
 
         cmbSlope.Items.Clear()
-        For intRow As Integer = 0 To dtSlope.Count - 1
-            cmbSlope.Items.Add(dtSlope.GetKey(intRow))
+        For intRow As Integer = 0 To slSlope.Count - 1
+            cmbSlope.Items.Add(slSlope.GetKey(intRow))
         Next
         cmbSlope.SelectedIndex = 0
     End Sub

@@ -99,10 +99,10 @@ Partial Public Class frmMain
     ' called to add the appopriate number of columns to the Trees screen
     Private Sub TreesAddColumn()
         Dim iPrevRow As Integer
+        Dim cmbSpeciesPrev As System.Windows.Forms.ComboBox
         Dim cmbClassPrev As System.Windows.Forms.ComboBox
-        Dim cmbRemovePrev As System.Windows.Forms.ComboBox
+        Dim cmbSpeciesCurr As System.Windows.Forms.ComboBox
         Dim cmbClassCurr As System.Windows.Forms.ComboBox
-        Dim cmbRemoveCurr As System.Windows.Forms.ComboBox
 
         ' Each row is exactly nine panel controls, added in this order: Insert (offset 0), species
         ' (1), DBH (2), length (3), class (4), quantity (5), ten year (6), Remove (7) and hidden
@@ -125,24 +125,24 @@ Partial Public Class frmMain
         ' since there is no split screen for remove, so remove is default
         If iRow > 1 Then
             iPrevRow = iRow - 2 ' two because 1 is subtracted for being on the previous row and another because controls and arrays start at zero
-            ' Whatever the variable names say, offset 1 is the species combo and offset 4 is the
-            ' class combo, so a new row copies species and class from the row above. Example with
-            ' iRow = 3: the row above starts at index 9 and the new row at 18.
-            cmbClassPrev = pnlTrees.Controls.Item((iPrevRow * 9) + 1)
-            cmbRemovePrev = pnlTrees.Controls.Item((iPrevRow * 9) + 4)
+            ' Offset 1 is the species combo and offset 4 is the class combo, so a new row copies
+            ' species and class from the row above. Example with iRow = 3: the row above starts at
+            ' index 9 and the new row at 18.
+            cmbSpeciesPrev = pnlTrees.Controls.Item((iPrevRow * 9) + 1)
+            cmbClassPrev = pnlTrees.Controls.Item((iPrevRow * 9) + 4)
 
             iPrevRow = iRow - 1
-            cmbClassCurr = pnlTrees.Controls.Item((iPrevRow * 9) + 1)
-            cmbRemoveCurr = pnlTrees.Controls.Item((iPrevRow * 9) + 4)
+            cmbSpeciesCurr = pnlTrees.Controls.Item((iPrevRow * 9) + 1)
+            cmbClassCurr = pnlTrees.Controls.Item((iPrevRow * 9) + 4)
 
-            cmbClassCurr.Text = cmbClassPrev.Text
+            cmbSpeciesCurr.Text = cmbSpeciesPrev.Text
 
             ' A Split class is not copied, because the split detail in the hidden textbox belongs
             ' to its own row. The new row falls back to the first class item instead.
-            If StrComp(cmbRemovePrev.Text, "Split", vbTextCompare) = 0 Then
-                cmbRemoveCurr.SelectedIndex = 0 'no text
+            If StrComp(cmbClassPrev.Text, "Split", vbTextCompare) = 0 Then
+                cmbClassCurr.SelectedIndex = 0 'no text
             Else
-                cmbRemoveCurr.Text = cmbRemovePrev.Text
+                cmbClassCurr.Text = cmbClassPrev.Text
             End If
         End If
         bChange = True

@@ -82,7 +82,7 @@ Partial Public Class frmMain
         Dim cmbSpecMain, cmbClassMain As ComboBox
         Dim txtDBHMain, txtLengthMain, txtQuantityMain, txtTenYearMain, txtSplitMain As TextBox
         Dim iSubRowMain As Integer
-        Dim dtNewTrees As DataRow
+        Dim drNewTree As DataRow
 
         TreesSaveRtn = False
 
@@ -119,26 +119,26 @@ Partial Public Class frmMain
                     bError = True
                     Exit For
                 End If
-                dtNewTrees = dtTrees.NewRow
-                dtNewTrees.Item("SpeciesCode") = cmbSpecMain.Text
+                drNewTree = dtTrees.NewRow
+                drNewTree.Item("SpeciesCode") = cmbSpecMain.Text
                 ' IsNumeric accepts decimals but CInt rounds them to even, so 12.5 is stored as 12
                 ' and 13.5 as 14.
-                dtNewTrees.Item("DBH") = CInt(txtDBHMain.Text)
-                dtNewTrees.Item("Length") = CInt(txtLengthMain.Text)
-                dtNewTrees.Item("Quantity") = CInt(txtQuantityMain.Text)
+                drNewTree.Item("DBH") = CInt(txtDBHMain.Text)
+                drNewTree.Item("Length") = CInt(txtLengthMain.Text)
+                drNewTree.Item("Quantity") = CInt(txtQuantityMain.Text)
                 ' For the Split class, the text from the split box is stored as ClassID instead of
                 ' the word "Split".
                 If StrComp(cmbClassMain.Text, "Split", CompareMethod.Text) = 0 Then
-                    dtNewTrees.Item("ClassID") = txtSplitMain.Text
+                    drNewTree.Item("ClassID") = txtSplitMain.Text
                 Else
-                    dtNewTrees.Item("ClassID") = cmbClassMain.Text
+                    drNewTree.Item("ClassID") = cmbClassMain.Text
                 End If
                 If IsNumeric(txtTenYearMain.Text) Then
-                    dtNewTrees.Item("TenYear") = CDec(txtTenYearMain.Text)
+                    drNewTree.Item("TenYear") = CDec(txtTenYearMain.Text)
                 Else
-                    dtNewTrees.Item("TenYear") = ""
+                    drNewTree.Item("TenYear") = ""
                 End If
-                dtTrees.Rows.Add(dtNewTrees)
+                dtTrees.Rows.Add(drNewTree)
             End If
         Next iRowCtr
         If bError Then
@@ -402,14 +402,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnWebsite_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnWebsite.Click
-        Dim frmBrowser As System.Windows.Forms.WebBrowser
+        Dim oBrowser As System.Windows.Forms.WebBrowser
 
-        frmBrowser = New WebBrowser
+        oBrowser = New WebBrowser
         ' Passing True opens the site in a new browser window. This WebBrowser is never added to a
         ' form, so it is disposed once it has passed the address on.
-        frmBrowser.Navigate("http://www.vendorsite.example", True)
-        frmBrowser.Show()
-        frmBrowser.Dispose()
+        oBrowser.Navigate("http://www.vendorsite.example", True)
+        oBrowser.Show()
+        oBrowser.Dispose()
     End Sub
 
     ''' <summary>
