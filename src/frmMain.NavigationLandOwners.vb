@@ -463,14 +463,14 @@ ErrorHandler:
                 drLandOwners = dtLandOwners.NewRow
                 drLandOwners.Item("Created") = #1/1/1900#
             End If
-            drLandOwners.Item("Name") = CStr(txtLOName.Text)
-            drLandOwners.Item("AddressLine1") = CStr(txtLOAddr1.Text)
-            drLandOwners.Item("AddressLine2") = CStr(txtLOAddr2.Text)
-            drLandOwners.Item("City") = CStr(txtLOCity.Text)
-            drLandOwners.Item("State") = CStr(txtLOState.Text)
-            drLandOwners.Item("PostalCode") = CStr(txtLOPostalCode.Text)
-            drLandOwners.Item("Phone") = CStr(txtLOPhone.Text)
-            drLandOwners.Item("EmailAddress") = CStr(txtLOEMail.Text)
+            drLandOwners.Item("Name") = txtLOName.Text
+            drLandOwners.Item("AddressLine1") = txtLOAddr1.Text
+            drLandOwners.Item("AddressLine2") = txtLOAddr2.Text
+            drLandOwners.Item("City") = txtLOCity.Text
+            drLandOwners.Item("State") = txtLOState.Text
+            drLandOwners.Item("PostalCode") = txtLOPostalCode.Text
+            drLandOwners.Item("Phone") = txtLOPhone.Text
+            drLandOwners.Item("EmailAddress") = txtLOEMail.Text
             drLandOwners.Item("LastUpdate") = Now
             If drFound.Length > 0 Then
                 ' AcceptChanges ends the edit and marks the row Unchanged before it is handed to
@@ -481,14 +481,14 @@ ErrorHandler:
             End If
         Else
             drLandOwners = dtLandOwners.NewRow
-            drLandOwners.Item("Name") = CStr(txtLOName.Text)
-            drLandOwners.Item("AddressLine1") = CStr(txtLOAddr1.Text)
-            drLandOwners.Item("AddressLine2") = CStr(txtLOAddr2.Text)
-            drLandOwners.Item("City") = CStr(txtLOCity.Text)
-            drLandOwners.Item("State") = CStr(txtLOState.Text)
-            drLandOwners.Item("PostalCode") = CStr(txtLOPostalCode.Text)
-            drLandOwners.Item("Phone") = CStr(txtLOPhone.Text)
-            drLandOwners.Item("EmailAddress") = CStr(txtLOEMail.Text)
+            drLandOwners.Item("Name") = txtLOName.Text
+            drLandOwners.Item("AddressLine1") = txtLOAddr1.Text
+            drLandOwners.Item("AddressLine2") = txtLOAddr2.Text
+            drLandOwners.Item("City") = txtLOCity.Text
+            drLandOwners.Item("State") = txtLOState.Text
+            drLandOwners.Item("PostalCode") = txtLOPostalCode.Text
+            drLandOwners.Item("Phone") = txtLOPhone.Text
+            drLandOwners.Item("EmailAddress") = txtLOEMail.Text
             drLandOwners.Item("Created") = #1/1/1900#
             drLandOwners.Item("LastUpdate") = Now
             dtLandOwners.Rows.Add(drLandOwners)

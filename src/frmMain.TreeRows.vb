@@ -445,7 +445,7 @@ Partial Public Class frmMain
 110:    cmbWork = sender
         ' if class = "Split" bring up tree split form
 200:    If StrComp(cmbWork.Items(cmbWork.SelectedIndex), "Split", vbTextCompare) = 0 Then
-210:        iFieldIndex = Int(pnlTrees.Controls.IndexOf(cmbWork))
+210:        iFieldIndex = pnlTrees.Controls.IndexOf(cmbWork)
 
             ' The class combo sits at offset 4, so subtracting 3 reaches the species combo at
             ' offset 1. Adding 7 afterwards reaches the hidden split textbox at offset 8. Example:
