@@ -25,9 +25,7 @@ Partial Public Class frmMain
             ' Each clause ends with " and " (five characters), so this drops the last one: "Name
             ' like '%oak%' and " becomes "Name like '%oak%'".
             sql = Mid(sql, 1, Len(sql) - 5)
-            Dim dt As New DataTable
-            dt = oIO.LandOwnersSearch(sql)
-            grdLandOwners.DataSource = dt
+            grdLandOwners.DataSource = oIO.LandOwnersSearch(sql)
         Else
             ' No criteria entered, so the full land owner list already loaded is shown instead of
             ' querying.
