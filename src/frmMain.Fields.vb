@@ -52,8 +52,8 @@ Partial Public Class frmMain
 	Private dtTrees As New DataTable	'For populating TreeGrid
 
 	'For populating PropGrid, StandGrid, PlotGrid, TreeGrid
-	Private iRow As Integer = 0
-	Private iYLoc As Integer = 8
+	Private iRow As Integer = iInitRow
+	Private iYLoc As Integer = iInitYLoc
 	Private iTabIndex As Integer = 1 'Start TabIndex at 1, the ItemNo will be at 0
 	Private iYInc As Integer = 32
 

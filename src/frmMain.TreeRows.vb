@@ -70,9 +70,9 @@ Partial Public Class frmMain
         End If
         ' These are the start values for the first row. iRow = 0 makes the next TreesAddColumn
         ' create row 1.
-        iYLoc = 8
-        iTabIndex = 5
-        iRow = 0
+        iYLoc = iInitYLoc
+        iTabIndex = iInitTabIndex
+        iRow = iInitRow
     End Sub
     ' initializes and populates the Trees screen 
     Private Sub TreesReset()
@@ -90,7 +90,7 @@ Partial Public Class frmMain
         ' 1 and the index below is never negative. It selects the Insert button of that last row.
         TreesAddColumn()
 
-        pnlTrees.Controls.Item((iRow * 9) - 9).Select()
+        pnlTrees.Controls.Item((iRow * iColumns) - iColumns).Select()
 
         ' Building the rows sets bChange, so it is cleared here so that a freshly loaded plot
         ' counts as unchanged.
@@ -128,12 +128,12 @@ Partial Public Class frmMain
             ' Offset 1 is the species combo and offset 4 is the class combo, so a new row copies
             ' species and class from the row above. Example with iRow = 3: the row above starts at
             ' index 9 and the new row at 18.
-            cmbSpeciesPrev = pnlTrees.Controls.Item((iPrevRow * 9) + 1)
-            cmbClassPrev = pnlTrees.Controls.Item((iPrevRow * 9) + 4)
+            cmbSpeciesPrev = pnlTrees.Controls.Item((iPrevRow * iColumns) + 1)
+            cmbClassPrev = pnlTrees.Controls.Item((iPrevRow * iColumns) + 4)
 
             iPrevRow = iRow - 1
-            cmbSpeciesCurr = pnlTrees.Controls.Item((iPrevRow * 9) + 1)
-            cmbClassCurr = pnlTrees.Controls.Item((iPrevRow * 9) + 4)
+            cmbSpeciesCurr = pnlTrees.Controls.Item((iPrevRow * iColumns) + 1)
+            cmbClassCurr = pnlTrees.Controls.Item((iPrevRow * iColumns) + 4)
 
             cmbSpeciesCurr.Text = cmbSpeciesPrev.Text
 
@@ -159,7 +159,7 @@ Partial Public Class frmMain
             TreesAddColumn()
             ' TreesAddColumn has just appended this row, so this is its base index. The values it
             ' copied from the row above are overwritten here.
-            Dim ibase As Integer = (iRow * 9) - 9
+            Dim ibase As Integer = (iRow * iColumns) - iColumns
             Dim cmbSpecies As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(ibase + 1)
             Dim txtDBH As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(ibase + 2)
             Dim txtLength As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(ibase + 3)
@@ -413,11 +413,11 @@ Partial Public Class frmMain
         ' first, so index + 9, the same field one row down, always exists. Example: DBH in the
         ' first row is index 2, which is row 0; with iRow = 1 a row is added and index 11 is
         ' selected.
-        iMyRow = Int(iFieldIndex / 9)
+        iMyRow = Int(iFieldIndex / iColumns)
         If (iMyRow + 1) = iRow Then
             TreesAddColumn()
         End If
-        pnlTrees.Controls.Item(iFieldIndex + 9).Select()
+        pnlTrees.Controls.Item(iFieldIndex + iColumns).Select()
     End Sub
     ' calls the generic combo box keypress method which handles the trapping the cr key to go to the next field
     Private Sub cmbClass_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles cmbClass.KeyPress
@@ -571,7 +571,7 @@ NoInstance:
         Dim btnInsertClicked As System.Windows.Forms.Button
         btnInsertClicked = sender
 
-        iMyRow = Int(pnlTrees.Controls.IndexOf(btnInsertClicked) / 9)
+        iMyRow = Int(pnlTrees.Controls.IndexOf(btnInsertClicked) / iColumns)
         ' IndexOf gives -1 for a control not in the panel, and Int(-1 / 9) is -1, so that case
         ' exits before any row is touched.
         If iMyRow < 0 Then
@@ -584,7 +584,7 @@ NoInstance:
         ' A copied Split class must not open the split dialog, so the populate flag is set meanwhile.
         bTreePopulate = True
         For iIndex = iRow - 1 To iMyRow + 1 Step -1
-            iPlace = (iIndex - 1) * 9
+            iPlace = (iIndex - 1) * iColumns
             Dim cmbSpeciesFrom As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(iPlace + 1)
             Dim txtTreeDBHFrom As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 2)
             Dim txtTreeLengthFrom As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 3)
@@ -593,7 +593,7 @@ NoInstance:
             Dim txtTenYearFrom As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 6)
             Dim txtClassSplitFrom As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 8)
 
-            iPlace = iIndex * 9
+            iPlace = iIndex * iColumns
             Dim cmbSpeciesTo As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(iPlace + 1)
             Dim txtTreeDBHTo As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 2)
             Dim txtTreeLengthTo As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 3)
@@ -615,7 +615,7 @@ NoInstance:
         ' The clicked row keeps its species and class, but its measurements are cleared and
         ' quantity goes back to 1. A Split class is reset to the first item because its split text
         ' is cleared below.
-        iPlace = iMyRow * 9
+        iPlace = iMyRow * iColumns
         Dim txtTreeDBH As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 2)
         Dim txtTreeLength As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 3)
         Dim cmbClass As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(iPlace + 4)

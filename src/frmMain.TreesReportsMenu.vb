@@ -14,7 +14,7 @@ Partial Public Class frmMain
         ' of the clicked button. For example, index 20 gives Int(20/9) = 2, the third row. IndexOf
         ' returns -1 when the button is not found, and Int(-1/9) floors to -1, which the check
         ' below catches.
-        iRowToRemove = Int(iRowToRemove / 9)
+        iRowToRemove = Int(iRowToRemove / iColumns)
         If iRowToRemove < 0 Then
             Exit Sub
         End If
@@ -25,7 +25,7 @@ Partial Public Class frmMain
         bTreePopulate = True
         For iRowCtr1 As Integer = iRowToRemove + 1 To iRow - 1
             iSubRowMain = iRowCtr1 - 1
-            iSubRowMain = iSubRowMain * 9
+            iSubRowMain = iSubRowMain * iColumns
             cmbSpecMain = CType(pnlTrees.Controls(iSubRowMain + 1), ComboBox)
             txtDBHMain = CType(pnlTrees.Controls(iSubRowMain + 2), TextBox)
             txtLengthMain = CType(pnlTrees.Controls(iSubRowMain + 3), TextBox)
@@ -33,7 +33,7 @@ Partial Public Class frmMain
             txtQuantityMain = CType(pnlTrees.Controls(iSubRowMain + 5), TextBox)
             txtTenYearMain = CType(pnlTrees.Controls(iSubRowMain + 6), TextBox)
             txtSplitMain = CType(pnlTrees.Controls(iSubRowMain + 8), TextBox)
-            iSubRowSub = iRowCtr1 * 9
+            iSubRowSub = iRowCtr1 * iColumns
             cmbSpecSub = CType(pnlTrees.Controls(iSubRowSub + 1), ComboBox)
             txtDBHSub = CType(pnlTrees.Controls(iSubRowSub + 2), TextBox)
             txtLengthSub = CType(pnlTrees.Controls(iSubRowSub + 3), TextBox)
@@ -53,7 +53,7 @@ Partial Public Class frmMain
         bTreePopulate = False
 
         iRow = iRow - 1
-        iSubRowMain = iRow * 9
+        iSubRowMain = iRow * iColumns
         ' Controls are removed from the highest offset down, so earlier removals never shift the
         ' indexes still to be removed.
         pnlTrees.Controls.Remove(pnlTrees.Controls(iSubRowMain + 8))
@@ -93,7 +93,7 @@ Partial Public Class frmMain
 
         bError = False
         For iRowCtr = 0 To iRow - 1
-            iSubRowMain = iRowCtr * 9
+            iSubRowMain = iRowCtr * iColumns
             cmbSpecMain = CType(pnlTrees.Controls(iSubRowMain + 1), ComboBox)
             txtDBHMain = CType(pnlTrees.Controls(iSubRowMain + 2), TextBox)
             txtLengthMain = CType(pnlTrees.Controls(iSubRowMain + 3), TextBox)
