@@ -20,11 +20,11 @@ Partial Public Class frmMain
 	Private oIO As New MainIO	'This for almost all file input/output
 
 	'Previous selection times
-	Private dtLOSelectPrev As Date = #1/1/1900#
-	Private dtPropSelectPrev As Date = #1/1/1900#
-	Private dtStandSelectPrev As Date = #1/1/1900#
-	Private dtPlotSelectPrev As Date = #1/1/1900#
-	Private dtTreeSelectPrev As Date = #1/1/1900#
+	Private dtLOSelectPrev As Date = dtInitial
+	Private dtPropSelectPrev As Date = dtInitial
+	Private dtStandSelectPrev As Date = dtInitial
+	Private dtPlotSelectPrev As Date = dtInitial
+	Private dtTreeSelectPrev As Date = dtInitial
 
 	'Declared to avoid multiple launches of forms
 	Private frmAbout As New frmAbout

@@ -43,7 +43,7 @@ Partial Public Class frmMain
             If IsDate(txtLOCreated.Text) Then
                 dtLOSelect = CDate(txtLOCreated.Text)
             Else
-                dtLOSelect = #1/1/1900#
+                dtLOSelect = dtInitial
             End If
             LandOwnersReset()
         End If
@@ -55,12 +55,12 @@ Partial Public Class frmMain
                 If IsDate(txtPropCreated.Text) Then
                     dtPropSelect = CDate(txtPropCreated.Text)
                 Else
-                    dtPropSelect = #1/1/1900#
+                    dtPropSelect = dtInitial
                 End If
                 PropertiesReset()
             Else
                 MsgBox("Please select a landowner first", vbOKOnly, "Error Connection")
-                dtLOSelect = #1/1/1900#
+                dtLOSelect = dtInitial
                 LandOwnersReset()
             End If
         End If
@@ -71,12 +71,12 @@ Partial Public Class frmMain
                 If IsDate(txtStandCreated.Text) Then
                     dtStandSelect = CDate(txtStandCreated.Text)
                 Else
-                    dtStandSelect = #1/1/1900#
+                    dtStandSelect = dtInitial
                 End If
                 StandsReset()
             Else
                 MsgBox("Please select a property first", vbOKOnly, "Error Connection")
-                dtPropSelect = #1/1/1900#
+                dtPropSelect = dtInitial
                 PropertiesReset()
             End If
         End If
@@ -86,7 +86,7 @@ Partial Public Class frmMain
                 If IsDate(txtPlotCreated.Text) Then
                     dtPlotSelect = CDate(txtPlotCreated.Text)
                 Else
-                    dtPlotSelect = #1/1/1900#
+                    dtPlotSelect = dtInitial
                 End If
                 PlotsReset()
             Else
@@ -101,7 +101,7 @@ Partial Public Class frmMain
                 TreesReset()
             Else
                 MsgBox("Please select a plot first", vbOKOnly, "Error Connection")
-                dtPlotSelect = #1/1/1900#
+                dtPlotSelect = dtInitial
                 PlotsReset()
             End If
         End If
@@ -111,7 +111,7 @@ Partial Public Class frmMain
                 Reporting()
             Else
                 MsgBox("Please select a property first", vbOKOnly, "Error Connection")
-                dtPropSelect = #1/1/1900#
+                dtPropSelect = dtInitial
                 PropertiesReset()
             End If
         End If
@@ -239,7 +239,7 @@ Partial Public Class frmMain
                     End If
                 Next
             Else
-                dtLOSelect = #1/1/1900#
+                dtLOSelect = dtInitial
                 LandOwnerInitial()
             End If
             grdLandOwners.Visible = True
@@ -297,7 +297,7 @@ ErrorHandler:
         dtLandOwners = oIO.LandOwnersRead
         ' #1/1/1900# means no landowner is selected. Only a later Created date loads a record, and
         ' anything else disables every downstream screen.
-        If dtLandOwners.Rows.Count > 0 And IsDate(dtLOSelect) And dtLOSelect > #1/1/1900# Then
+        If dtLandOwners.Rows.Count > 0 And IsDate(dtLOSelect) And dtLOSelect > dtInitial Then
             ' If no row matches, the fields keep their current text.
             drFound = dtLandOwners.Select("Created = '" & dtLOSelect.ToString & "'")
             If drFound.Length > 0 Then
@@ -333,7 +333,7 @@ ErrorHandler:
             btnLOSearch.Visible = True
         End If
         If IsDate(txtLOCreated.Text) Then
-            If CDate(txtLOCreated.Text) > #1/1/1900# Then
+            If CDate(txtLOCreated.Text) > dtInitial Then
                 itmDelete.Visible = True
                 itmCancel.Visible = True
             Else
@@ -352,7 +352,7 @@ ErrorHandler:
     Public Sub LandOwnerInitial()
         ' Downstream screens are disabled only when nothing is selected. This clears the fields
         ' but leaves dtLOSelect as it is.
-        If dtLOSelect = #1/1/1900# Then
+        If dtLOSelect = dtInitial Then
             itmScrnProperties.Enabled = False
             itmScrnStands.Enabled = False
             itmScrnPlots.Enabled = False
@@ -461,7 +461,7 @@ ErrorHandler:
                 drLandOwners.BeginEdit()
             Else
                 drLandOwners = dtLandOwners.NewRow
-                drLandOwners.Item("Created") = #1/1/1900#
+                drLandOwners.Item("Created") = dtInitial
             End If
             drLandOwners.Item("Name") = txtLOName.Text
             drLandOwners.Item("AddressLine1") = txtLOAddr1.Text
@@ -489,7 +489,7 @@ ErrorHandler:
             drLandOwners.Item("PostalCode") = txtLOPostalCode.Text
             drLandOwners.Item("Phone") = txtLOPhone.Text
             drLandOwners.Item("EmailAddress") = txtLOEMail.Text
-            drLandOwners.Item("Created") = #1/1/1900#
+            drLandOwners.Item("Created") = dtInitial
             drLandOwners.Item("LastUpdate") = Now
             dtLandOwners.Rows.Add(drLandOwners)
         End If
@@ -565,7 +565,7 @@ ErrorHandler:
         Dim iAns As Integer
         If Not IsDate(txtLOCreated.Text) Then
             MsgBox("Must select a row before it can be deleted", vbOKOnly, "Delete Notification")
-        ElseIf CDate(txtLOCreated.Text) <= #1/1/1900# Then
+        ElseIf CDate(txtLOCreated.Text) <= dtInitial Then
             MsgBox("Must select a row before it can be deleted", vbOKOnly, "Delete Notification")
         Else
             sMsg = "Do you wish delete all information related to this record?"
@@ -576,7 +576,7 @@ ErrorHandler:
             ' marker and the screen is rebuilt.
             sMsg = oIO.LandOwnersDelete(dtLOSelect)
             If Len(sMsg) = 0 Then
-                dtLOSelect = #1/1/1900#
+                dtLOSelect = dtInitial
                 Call LandOwnersReset()
                 Call LandOwnerInitial()
             Else
@@ -594,7 +594,7 @@ ErrorHandler:
     Private Sub txtLOCreated_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLOCreated.TextChanged
         Dim bChanged As Boolean
         bChanged = False
-        If dtLOSelect = #1/1/1900# Or dtLOSelectPrev = #1/1/1900# Then bChanged = True
+        If dtLOSelect = dtInitial Or dtLOSelectPrev = dtInitial Then bChanged = True
         If dtLOSelect <> dtLOSelectPrev Then bChanged = True
         If bChanged Then
             Call PropertyInitial()

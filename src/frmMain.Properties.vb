@@ -170,7 +170,7 @@ L1:
         dtProperties = oIO.PropertiesRead(dtLOSelect)
         ' 1/1/1900 in dtPropSelect means no property is selected; then the fields are hidden and
         ' the child screens disabled.
-        If dtProperties.Rows.Count > 0 And IsDate(dtPropSelect) And dtPropSelect > #1/1/1900# Then
+        If dtProperties.Rows.Count > 0 And IsDate(dtPropSelect) And dtPropSelect > dtInitial Then
             Dim foundRows() As DataRow
             foundRows = dtProperties.Select("Created = '" & dtPropSelect.ToString & "'")
             If foundRows.Length > 0 Then
@@ -243,7 +243,7 @@ L1:
         If IsDate(txtPropCreated.Text) Then
             ' The text is converted to a date for the comparison; the 1/1/1900 marker does not
             ' count as a stored record.
-            If txtPropCreated.Text > #1/1/1900# Then
+            If txtPropCreated.Text > dtInitial Then
                 itmDelete.Visible = True
                 itmCancel.Visible = True
             Else
@@ -260,7 +260,7 @@ L1:
     Public Sub PropertyInitial()
         ' Child screens are disabled only when no property is selected; with a selection they keep
         ' their current state.
-        If dtPropSelect = #1/1/1900# Then
+        If dtPropSelect = dtInitial Then
             itmScrnStands.Enabled = False
             itmScrnPlots.Enabled = False
             itmScrnTrees.Enabled = False
@@ -335,7 +335,7 @@ L1:
                 drNew = dtProperties.NewRow
                 ' 1/1/1900 is the marker for "not yet created" used throughout this form; a
                 ' Created text that is a date but not in the table is treated as a new row.
-                drNew("Created") = #1/1/1900#
+                drNew("Created") = dtInitial
                 drNew("LandOwner") = dtLOSelect
             End If
             drNew("Description") = txtPropDescription.Text
@@ -365,7 +365,7 @@ L1:
             drNew("Range") = cmbPropRange.Text
             drNew("State") = txtPropState.Text
             drNew("LandOwner") = dtLOSelect
-            drNew("Created") = #1/1/1900#
+            drNew("Created") = dtInitial
             drNew("LastUpdate") = dtNow
             drNew("Timber") = chkPropTimber.Checked
             dtProperties.Rows.Add(drNew)
@@ -407,7 +407,7 @@ L0:
         If IsDate(txtPropCreated.Text) = False Then
             MsgBox("Must select a row before it can be deleted", MsgBoxStyle.OkOnly, "Delete Notification")
             Exit Sub
-        ElseIf txtPropCreated.Text <= #1/1/1900# Then
+        ElseIf txtPropCreated.Text <= dtInitial Then
             MsgBox("Must select a row before it can be deleted", MsgBoxStyle.OkOnly, "Delete Notification")
             Exit Sub
         End If
@@ -423,7 +423,7 @@ L0:
         If Len(rtn) = 0 Then
             ' Reset to the marker first so PropertiesReset finds no row to reselect and the form
             ' returns to an empty property.
-            dtPropSelect = #1/1/1900#
+            dtPropSelect = dtInitial
             Call PropertiesReset()
             Call PropertyInitial()
         Else
@@ -493,7 +493,7 @@ L0:
         ' Child screens are cleared whenever the selection changes or either value is the 1/1/1900
         ' marker; dtPropSelectPrev is updated afterwards so the next change compares against this
         ' one.
-        If dtPropSelect = #1/1/1900# Or dtPropSelectPrev = #1/1/1900# Then bChanged = True
+        If dtPropSelect = dtInitial Or dtPropSelectPrev = dtInitial Then bChanged = True
         If dtPropSelect <> dtPropSelectPrev Then bChanged = True
         If bChanged = True Then
             Call StandInitial()

@@ -18,7 +18,7 @@ Partial Public Class frmMain
         dtStands = oIO.StandsRead(dtPropSelect)
         ' A date of 1/1/1900 or earlier means no stand is selected. A new row carries that same
         ' date until the database assigns its creation time.
-        If dtStands.Rows.Count > 0 And IsDate(dtStandSelect) And dtStandSelect > #1/1/1900# Then
+        If dtStands.Rows.Count > 0 And IsDate(dtStandSelect) And dtStandSelect > dtInitial Then
             ' The stand's Created timestamp is its key. The filter compares it as text, so the
             ' timestamp must format the same way in dtStandSelect and in the table.
             Dim dtRows() As DataRow = dtStands.Select("Created = '" & dtStandSelect.ToString & "'")
@@ -107,7 +107,7 @@ Partial Public Class frmMain
         ' Delete and Cancel only appear for a stand already stored with a real creation date,
         ' never for one still being added.
         If IsDate(txtStandCreated.Text) Then
-            If CDate(txtStandCreated.Text) > #1/1/1900# Then
+            If CDate(txtStandCreated.Text) > dtInitial Then
                 itmDelete.Visible = True
                 itmCancel.Visible = True
             Else
@@ -133,7 +133,7 @@ Partial Public Class frmMain
     Public Sub StandInitial()
         'Resets stand fields when the stand selection is being canceled 
 
-        If dtStandSelect = #1/1/1900# Then
+        If dtStandSelect = dtInitial Then
             'Resets plots and trees options to hide
             itmScrnPlots.Enabled = False
             itmScrnTrees.Enabled = False
@@ -223,7 +223,7 @@ Partial Public Class frmMain
                 ' If the stand is no longer in the table, it is rebuilt as a new row with the
                 ' 1/1/1900 marker, the same way as the new-stand branch below.
                 dtRow = dtStands.NewRow
-                dtRow.Item("Created") = #1/1/1900#
+                dtRow.Item("Created") = dtInitial
                 dtRow.Item("Property") = dtPropSelect
             End If
             dtRow.Item("Description") = txtStandDesc.Text
@@ -265,7 +265,7 @@ Partial Public Class frmMain
             dtRow.Item("PrismFactor") = CInt(cmbPrismFactor.Text)
             dtRow.Item("Slope") = CInt(cmbSlope.Text)
             dtRow.Item("Property") = dtPropSelect
-            dtRow.Item("Created") = #1/1/1900#
+            dtRow.Item("Created") = dtInitial
             dtRow.Item("LastUpdate") = Now
             dtRow.Item("Name") = txtStandName.Text
             If cmbStandingTree.SelectedIndex = 0 Then
@@ -330,7 +330,7 @@ StandSaveErr:
             'No selected row has been selected
             MsgBox("Must select a row before it can be deleted", , "Delete Notification")
             Exit Sub
-        ElseIf CDate(txtStandCreated.Text) <= #1/1/1900# Then
+        ElseIf CDate(txtStandCreated.Text) <= dtInitial Then
             'No selected row has been selected
             MsgBox("Must select a row before it can be deleted", , "Delete Notification")
             Exit Sub
@@ -349,7 +349,7 @@ StandSaveErr:
         ' StandsReset so the reload does not try to show the deleted stand.
         If Len(strMsg) = 0 Then
             'No selected row has been selected
-            dtStandSelect = #1/1/1900#
+            dtStandSelect = dtInitial
             'Updates the grid and resets fields in the database
             StandsReset()
             'Initializes fields
@@ -501,7 +501,7 @@ StandSaveErr:
 
         ' A 1/1/1900 selection on either side, or any change of stand, forces the plots and trees
         ' to be cleared.
-        If dtStandSelect = #1/1/1900# Or dtStandSelectPrev = #1/1/1900# Then
+        If dtStandSelect = dtInitial Or dtStandSelectPrev = dtInitial Then
             bInitial = True
         End If
 
@@ -686,7 +686,7 @@ ResetPlotErr:
         dtPlots = oIO.PlotsRead(dtStandSelect)
 
         ' 1/1/1900 or earlier means no plot is selected.
-        If dtPlots.Rows.Count > 0 And IsDate(dtPlotSelect) And dtPlotSelect > #1/1/1900# Then
+        If dtPlots.Rows.Count > 0 And IsDate(dtPlotSelect) And dtPlotSelect > dtInitial Then
             dtRows = dtPlots.Select("Created = '" & dtPlotSelect.ToString & "'")
             If dtRows.Length > 0 Then
                 'Notes
@@ -724,7 +724,7 @@ ResetPlotErr:
         If IsDate(txtPlotCreated.Text) Then
             dtPlotSelect = CDate(txtPlotCreated.Text)
             dtTrees = oIO.TreesRead(dtPlotSelect)
-            If CDate(txtPlotCreated.Text) > #1/1/1900# Then
+            If CDate(txtPlotCreated.Text) > dtInitial Then
                 itmDelete.Visible = True
                 itmCancel.Visible = True
             Else
@@ -749,7 +749,7 @@ ResetPlotErr:
     Public Sub PlotInitial()
         'Resets plot fields when a different plot has been selected 
 
-        If dtPlotSelect = #1/1/1900# Then
+        If dtPlotSelect = dtInitial Then
             'Resets trees option to hide
             itmScrnTrees.Enabled = False
         End If
@@ -801,7 +801,7 @@ ResetPlotErr:
                 dtRow.BeginEdit()
             Else
                 dtRow = dtPlots.NewRow
-                dtRow.Item("Created") = #1/1/1900#
+                dtRow.Item("Created") = dtInitial
                 dtRow.Item("Stand") = dtStandSelect
             End If
             dtRow.Item("Notes") = txtPlotNotes.Text
@@ -816,7 +816,7 @@ ResetPlotErr:
             dtRow = dtPlots.NewRow
             dtRow.Item("Notes") = txtPlotNotes.Text
             dtRow.Item("Stand") = dtStandSelect
-            dtRow.Item("Created") = #1/1/1900#
+            dtRow.Item("Created") = dtInitial
             dtRow.Item("LastUpdate") = Now
             dtPlots.Rows.Add(dtRow)
         End If
@@ -868,7 +868,7 @@ PlotSaveErr:
             'No selected row has been selected
             MsgBox("Must select a row before it can be deleted", , "Delete Notification")
             Exit Sub
-        ElseIf CDate(txtPlotCreated.Text) <= #1/1/1900# Then
+        ElseIf CDate(txtPlotCreated.Text) <= dtInitial Then
             'No selected row has been selected
             MsgBox("Must select a row before it can be deleted", , "Delete Notification")
             Exit Sub
@@ -887,7 +887,7 @@ PlotSaveErr:
         ' deleted plot is not looked for.
         If Len(strMsg) = 0 Then
             'No selected row has been selected
-            dtPlotSelect = #1/1/1900#
+            dtPlotSelect = dtInitial
             'Updates the grid and resets fields in the database
             PlotsReset()
             'Initializes fields

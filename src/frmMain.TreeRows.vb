@@ -12,7 +12,7 @@ Partial Public Class frmMain
     Private Sub txtPlotCreated_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPlotCreated.TextChanged
         Dim bDo As Boolean = False
         ' A date of 1/1/1900 in either value forces the reset, and so does a change of plot date.
-        If dtPlotSelect = #1/1/1900# Or dtPlotSelectPrev = #1/1/1900# Then
+        If dtPlotSelect = dtInitial Or dtPlotSelectPrev = dtInitial Then
             bDo = True
         End If
         If dtPlotSelect <> dtPlotSelectPrev Then

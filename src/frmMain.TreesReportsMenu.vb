@@ -291,7 +291,7 @@ Partial Public Class frmMain
         drPlot = dtPlots.NewRow
         ' Created is given a fixed placeholder here. The table is re-read after the save, so the
         ' selection below uses the stored values.
-        drPlot.Item("Created") = New DateTime(1900, 1, 1)
+        drPlot.Item("Created") = dtInitial
         drPlot.Item("Stand") = dtStandSelect
         drPlot.Item("Notes") = sNotes
         drPlot.Item("LastUpdate") = Now
