@@ -126,7 +126,7 @@ Partial Public Class frmMain
         If bChange Then
             sMsg = "Changes have been made.  Would you like to cancel moving to a new screen?"
             iAns = MsgBox(sMsg, vbYesNo, "Change Notification")
-            If iAns = 6 Then e.Cancel = True
+            If iAns = vbYes Then e.Cancel = True
         End If
         ' Each tab is refused while its menu item is disabled, so these checks follow the same
         ' Enabled flags that the picture buttons and btnLOProp test.
@@ -571,7 +571,7 @@ ErrorHandler:
             sMsg = "Do you wish delete all information related to this record?"
             iAns = MsgBox(sMsg, vbYesNo, "Delete Notification")
             ' 7 is a No answer.
-            If iAns = 7 Then Exit Sub
+            If iAns = vbNo Then Exit Sub
             ' An empty reply means the delete succeeded. The selection then goes back to the
             ' marker and the screen is rebuilt.
             sMsg = oIO.LandOwnersDelete(dtLOSelect)

@@ -204,7 +204,7 @@ Partial Public Class frmMain
         ' moves on without saving, and a failed save cancels the move.
         If bChange <> 0 Then
             iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iResponse = 6 Then
+            If iResponse = vbYes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
@@ -241,7 +241,7 @@ Partial Public Class frmMain
 
         If bChange <> 0 Then
             iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iResponse = 6 Then
+            If iResponse = vbYes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
@@ -277,7 +277,7 @@ Partial Public Class frmMain
 
         If bChange <> 0 Then
             iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iResponse = 6 Then
+            If iResponse = vbYes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
