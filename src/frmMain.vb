@@ -137,8 +137,7 @@ Partial Public Class frmMain
     Friend WithEvents vwrReports As CrystalDecisions.Windows.Forms.CrystalReportViewer
     ''' <summary>
     ''' This file imports neither System.Windows.Forms nor System.Drawing, so the unqualified
-    ''' ToolStripSeparator, Button, ComboBox, TextBox and Color declarations depend on project-level
-    ''' imports.
+    ''' ToolStripSeparator declaration depends on project-level imports.
     ''' </summary>
     Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
 
