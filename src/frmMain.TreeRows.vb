@@ -168,7 +168,7 @@ Partial Public Class frmMain
             Dim txtTenYear As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(ibase + 6)
             Dim txtClassSplit As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(ibase + 8)
 
-            Dim iPassSearch As Integer
+            Dim iPos As Integer
 
             cmbSpecies.Text = dtTrees.Rows(i).Item("SpeciesCode")
             txtDBH.Text = dtTrees.Rows(i).Item("DBH")
@@ -178,13 +178,13 @@ Partial Public Class frmMain
             ' before the first ':' is shown, or the whole value if there is no colon. Example:
             ' "X:2;Y:3" shows Split, "X:5" shows X and "X" shows X. The full ClassID is kept in
             ' the hidden textbox in every case.
-            iPassSearch = InStr(dtTrees.Rows(i).Item("ClassID"), ";")
-            If iPassSearch > 0 Then
+            iPos = InStr(dtTrees.Rows(i).Item("ClassID"), ";")
+            If iPos > 0 Then
                 cmbClass.Text = "Split"
             Else
-                iPassSearch = InStr(dtTrees.Rows(i).Item("ClassID"), ":")
-                If iPassSearch > 0 Then
-                    cmbClass.Text = Mid(dtTrees.Rows(i).Item("ClassID"), 1, iPassSearch - 1)
+                iPos = InStr(dtTrees.Rows(i).Item("ClassID"), ":")
+                If iPos > 0 Then
+                    cmbClass.Text = Mid(dtTrees.Rows(i).Item("ClassID"), 1, iPos - 1)
                 Else
                     cmbClass.Text = dtTrees.Rows(i).Item("ClassID")
                 End If
@@ -329,7 +329,7 @@ Partial Public Class frmMain
 
         ' The handlers are attached after the default selection, so setting SelectedIndex above
         ' does not open the split dialog.
-        AddHandler cmbClass.SelectedIndexChanged, AddressOf cmbClass_SelectedIndexChange
+        AddHandler cmbClass.SelectedIndexChanged, AddressOf cmbClass_SelectedIndexChanged
         AddHandler cmbClass.Enter, AddressOf cmbClass_Enter
         AddHandler cmbClass.TextChanged, AddressOf cmbClass_TextChanged
         AddHandler cmbClass.KeyPress, AddressOf cmbClass_KeyPress
@@ -498,7 +498,7 @@ NoInstance:
         Dim txtClassSplit As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iIndex)
         txtClassSplit.Text = sSplit
     End Sub
-    Private Sub cmbClass_SelectedIndexChange(sender As Object, e As System.EventArgs) Handles cmbClass.SelectedIndexChanged
+    Private Sub cmbClass_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cmbClass.SelectedIndexChanged
         bChange = True
         LoadTreeClassSplit(sender)
     End Sub
