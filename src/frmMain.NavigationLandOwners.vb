@@ -43,7 +43,7 @@ Partial Public Class frmMain
             If IsDate(txtLOCreated.Text) Then
                 dtLOSelect = CDate(txtLOCreated.Text)
             Else
-                dtLOSelect = #1/1/1900#
+                dtLOSelect = dtInitial
             End If
             LandOwnersReset()
         End If
@@ -55,12 +55,12 @@ Partial Public Class frmMain
                 If IsDate(txtPropCreated.Text) Then
                     dtPropSelect = CDate(txtPropCreated.Text)
                 Else
-                    dtPropSelect = #1/1/1900#
+                    dtPropSelect = dtInitial
                 End If
                 PropertiesReset()
             Else
                 MsgBox("Please select a landowner first", vbOKOnly, "Error Connection")
-                dtLOSelect = #1/1/1900#
+                dtLOSelect = dtInitial
                 LandOwnersReset()
             End If
         End If
@@ -71,12 +71,12 @@ Partial Public Class frmMain
                 If IsDate(txtStandCreated.Text) Then
                     dtStandSelect = CDate(txtStandCreated.Text)
                 Else
-                    dtStandSelect = #1/1/1900#
+                    dtStandSelect = dtInitial
                 End If
                 StandsReset()
             Else
                 MsgBox("Please select a property first", vbOKOnly, "Error Connection")
-                dtPropSelect = #1/1/1900#
+                dtPropSelect = dtInitial
                 PropertiesReset()
             End If
         End If
@@ -86,7 +86,7 @@ Partial Public Class frmMain
                 If IsDate(txtPlotCreated.Text) Then
                     dtPlotSelect = CDate(txtPlotCreated.Text)
                 Else
-                    dtPlotSelect = #1/1/1900#
+                    dtPlotSelect = dtInitial
                 End If
                 PlotsReset()
             Else
@@ -101,7 +101,7 @@ Partial Public Class frmMain
                 TreesReset()
             Else
                 MsgBox("Please select a plot first", vbOKOnly, "Error Connection")
-                dtPlotSelect = #1/1/1900#
+                dtPlotSelect = dtInitial
                 PlotsReset()
             End If
         End If
@@ -111,7 +111,7 @@ Partial Public Class frmMain
                 Reporting()
             Else
                 MsgBox("Please select a property first", vbOKOnly, "Error Connection")
-                dtPropSelect = #1/1/1900#
+                dtPropSelect = dtInitial
                 PropertiesReset()
             End If
         End If
@@ -126,7 +126,7 @@ Partial Public Class frmMain
         If bChange Then
             sMsg = "Changes have been made.  Would you like to cancel moving to a new screen?"
             iAns = MsgBox(sMsg, vbYesNo, "Change Notification")
-            If iAns = 6 Then e.Cancel = True
+            If iAns = vbYes Then e.Cancel = True
         End If
         ' Each tab is refused while its menu item is disabled, so these checks follow the same
         ' Enabled flags that the picture buttons and btnLOProp test.
@@ -239,7 +239,7 @@ Partial Public Class frmMain
                     End If
                 Next
             Else
-                dtLOSelect = #1/1/1900#
+                dtLOSelect = dtInitial
                 LandOwnerInitial()
             End If
             grdLandOwners.Visible = True
@@ -293,24 +293,24 @@ ErrorHandler:
         grdLandOwners.TableStyles(0).GridColumnStyles(9).Width = 0 'LastUpdate
     End Sub
     Private Sub LandOwnerReset()
-        Dim drSize As DataRow()
+        Dim drFound As DataRow()
         dtLandOwners = oIO.LandOwnersRead
         ' #1/1/1900# means no landowner is selected. Only a later Created date loads a record, and
         ' anything else disables every downstream screen.
-        If dtLandOwners.Rows.Count > 0 And IsDate(dtLOSelect) And dtLOSelect > #1/1/1900# Then
+        If dtLandOwners.Rows.Count > 0 And IsDate(dtLOSelect) And dtLOSelect > dtInitial Then
             ' If no row matches, the fields keep their current text.
-            drSize = dtLandOwners.Select("Created = '" & dtLOSelect.ToString & "'")
-            If drSize.Length > 0 Then
-                txtLOName.Text = drSize(0).Item("Name")
-                txtLOAddr1.Text = drSize(0).Item("AddressLine1")
-                txtLOAddr2.Text = drSize(0).Item("AddressLine2")
-                txtLOCity.Text = drSize(0).Item("City")
-                txtLOState.Text = drSize(0).Item("State")
-                txtLOPostalCode.Text = drSize(0).Item("PostalCode")
-                txtLOPhone.Text = drSize(0).Item("Phone")
-                txtLOEMail.Text = drSize(0).Item("EmailAddress")
-                txtLOCreated.Text = drSize(0).Item("Created")
-                txtLOLastUpdate.Text = drSize(0).Item("LastUpdate")
+            drFound = dtLandOwners.Select("Created = '" & dtLOSelect.ToString & "'")
+            If drFound.Length > 0 Then
+                txtLOName.Text = drFound(0).Item("Name")
+                txtLOAddr1.Text = drFound(0).Item("AddressLine1")
+                txtLOAddr2.Text = drFound(0).Item("AddressLine2")
+                txtLOCity.Text = drFound(0).Item("City")
+                txtLOState.Text = drFound(0).Item("State")
+                txtLOPostalCode.Text = drFound(0).Item("PostalCode")
+                txtLOPhone.Text = drFound(0).Item("Phone")
+                txtLOEMail.Text = drFound(0).Item("EmailAddress")
+                txtLOCreated.Text = drFound(0).Item("Created")
+                txtLOLastUpdate.Text = drFound(0).Item("LastUpdate")
                 txtLOCreated.Visible = True
                 lblLOCreated.Visible = True
                 lblLOLastUpdate.Visible = True
@@ -333,7 +333,7 @@ ErrorHandler:
             btnLOSearch.Visible = True
         End If
         If IsDate(txtLOCreated.Text) Then
-            If CDate(txtLOCreated.Text) > #1/1/1900# Then
+            If CDate(txtLOCreated.Text) > dtInitial Then
                 itmDelete.Visible = True
                 itmCancel.Visible = True
             Else
@@ -352,7 +352,7 @@ ErrorHandler:
     Public Sub LandOwnerInitial()
         ' Downstream screens are disabled only when nothing is selected. This clears the fields
         ' but leaves dtLOSelect as it is.
-        If dtLOSelect = #1/1/1900# Then
+        If dtLOSelect = dtInitial Then
             itmScrnProperties.Enabled = False
             itmScrnStands.Enabled = False
             itmScrnPlots.Enabled = False
@@ -383,7 +383,7 @@ ErrorHandler:
     Private Function LandOwnerSaveRtn() As String
         Dim drLandOwners As DataRow
         Dim iIndexOf As Integer
-        Dim drSize As DataRow()
+        Dim drFound As DataRow()
         On Error GoTo ErrorHandler
         txtLOName.Text = Trim(txtLOName.Text)
         txtLOAddr1.Text = Trim(txtLOAddr1.Text)
@@ -455,24 +455,24 @@ ErrorHandler:
         If IsDate(txtLOCreated.Text) Then
             ' The lookup matches on the string form of Created. Rows with equal Created values
             ' can't be told apart, and the first match is used.
-            drSize = dtLandOwners.Select("Created = '" & txtLOCreated.Text & "'")
-            If drSize.Length > 0 Then
-                drLandOwners = drSize(0)
+            drFound = dtLandOwners.Select("Created = '" & txtLOCreated.Text & "'")
+            If drFound.Length > 0 Then
+                drLandOwners = drFound(0)
                 drLandOwners.BeginEdit()
             Else
                 drLandOwners = dtLandOwners.NewRow
-                drLandOwners.Item("Created") = #1/1/1900#
+                drLandOwners.Item("Created") = dtInitial
             End If
-            drLandOwners.Item("Name") = CStr(txtLOName.Text)
-            drLandOwners.Item("AddressLine1") = CStr(txtLOAddr1.Text)
-            drLandOwners.Item("AddressLine2") = CStr(txtLOAddr2.Text)
-            drLandOwners.Item("City") = CStr(txtLOCity.Text)
-            drLandOwners.Item("State") = CStr(txtLOState.Text)
-            drLandOwners.Item("PostalCode") = CStr(txtLOPostalCode.Text)
-            drLandOwners.Item("Phone") = CStr(txtLOPhone.Text)
-            drLandOwners.Item("EmailAddress") = CStr(txtLOEMail.Text)
+            drLandOwners.Item("Name") = txtLOName.Text
+            drLandOwners.Item("AddressLine1") = txtLOAddr1.Text
+            drLandOwners.Item("AddressLine2") = txtLOAddr2.Text
+            drLandOwners.Item("City") = txtLOCity.Text
+            drLandOwners.Item("State") = txtLOState.Text
+            drLandOwners.Item("PostalCode") = txtLOPostalCode.Text
+            drLandOwners.Item("Phone") = txtLOPhone.Text
+            drLandOwners.Item("EmailAddress") = txtLOEMail.Text
             drLandOwners.Item("LastUpdate") = Now
-            If drSize.Length > 0 Then
+            If drFound.Length > 0 Then
                 ' AcceptChanges ends the edit and marks the row Unchanged before it is handed to
                 ' LandOwnersSave.
                 drLandOwners.AcceptChanges()
@@ -481,15 +481,15 @@ ErrorHandler:
             End If
         Else
             drLandOwners = dtLandOwners.NewRow
-            drLandOwners.Item("Name") = CStr(txtLOName.Text)
-            drLandOwners.Item("AddressLine1") = CStr(txtLOAddr1.Text)
-            drLandOwners.Item("AddressLine2") = CStr(txtLOAddr2.Text)
-            drLandOwners.Item("City") = CStr(txtLOCity.Text)
-            drLandOwners.Item("State") = CStr(txtLOState.Text)
-            drLandOwners.Item("PostalCode") = CStr(txtLOPostalCode.Text)
-            drLandOwners.Item("Phone") = CStr(txtLOPhone.Text)
-            drLandOwners.Item("EmailAddress") = CStr(txtLOEMail.Text)
-            drLandOwners.Item("Created") = #1/1/1900#
+            drLandOwners.Item("Name") = txtLOName.Text
+            drLandOwners.Item("AddressLine1") = txtLOAddr1.Text
+            drLandOwners.Item("AddressLine2") = txtLOAddr2.Text
+            drLandOwners.Item("City") = txtLOCity.Text
+            drLandOwners.Item("State") = txtLOState.Text
+            drLandOwners.Item("PostalCode") = txtLOPostalCode.Text
+            drLandOwners.Item("Phone") = txtLOPhone.Text
+            drLandOwners.Item("EmailAddress") = txtLOEMail.Text
+            drLandOwners.Item("Created") = dtInitial
             drLandOwners.Item("LastUpdate") = Now
             dtLandOwners.Rows.Add(drLandOwners)
         End If
@@ -565,18 +565,18 @@ ErrorHandler:
         Dim iAns As Integer
         If Not IsDate(txtLOCreated.Text) Then
             MsgBox("Must select a row before it can be deleted", vbOKOnly, "Delete Notification")
-        ElseIf CDate(txtLOCreated.Text) <= #1/1/1900# Then
+        ElseIf CDate(txtLOCreated.Text) <= dtInitial Then
             MsgBox("Must select a row before it can be deleted", vbOKOnly, "Delete Notification")
         Else
             sMsg = "Do you wish delete all information related to this record?"
             iAns = MsgBox(sMsg, vbYesNo, "Delete Notification")
             ' 7 is a No answer.
-            If iAns = 7 Then Exit Sub
+            If iAns = vbNo Then Exit Sub
             ' An empty reply means the delete succeeded. The selection then goes back to the
             ' marker and the screen is rebuilt.
             sMsg = oIO.LandOwnersDelete(dtLOSelect)
             If Len(sMsg) = 0 Then
-                dtLOSelect = #1/1/1900#
+                dtLOSelect = dtInitial
                 Call LandOwnersReset()
                 Call LandOwnerInitial()
             Else
@@ -594,7 +594,7 @@ ErrorHandler:
     Private Sub txtLOCreated_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLOCreated.TextChanged
         Dim bChanged As Boolean
         bChanged = False
-        If dtLOSelect = #1/1/1900# Or dtLOSelectPrev = #1/1/1900# Then bChanged = True
+        If dtLOSelect = dtInitial Or dtLOSelectPrev = dtInitial Then bChanged = True
         If dtLOSelect <> dtLOSelectPrev Then bChanged = True
         If bChanged Then
             Call PropertyInitial()

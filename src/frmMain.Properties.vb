@@ -25,9 +25,7 @@ Partial Public Class frmMain
             ' Each clause ends with " and " (five characters), so this drops the last one: "Name
             ' like '%oak%' and " becomes "Name like '%oak%'".
             sql = Mid(sql, 1, Len(sql) - 5)
-            Dim dt As New DataTable
-            dt = oIO.LandOwnersSearch(sql)
-            grdLandOwners.DataSource = dt
+            grdLandOwners.DataSource = oIO.LandOwnersSearch(sql)
         Else
             ' No criteria entered, so the full land owner list already loaded is shown instead of
             ' querying.
@@ -172,7 +170,7 @@ L1:
         dtProperties = oIO.PropertiesRead(dtLOSelect)
         ' 1/1/1900 in dtPropSelect means no property is selected; then the fields are hidden and
         ' the child screens disabled.
-        If dtProperties.Rows.Count > 0 And IsDate(dtPropSelect) And dtPropSelect > #1/1/1900# Then
+        If dtProperties.Rows.Count > 0 And IsDate(dtPropSelect) And dtPropSelect > dtInitial Then
             Dim foundRows() As DataRow
             foundRows = dtProperties.Select("Created = '" & dtPropSelect.ToString & "'")
             If foundRows.Length > 0 Then
@@ -245,7 +243,7 @@ L1:
         If IsDate(txtPropCreated.Text) Then
             ' The text is converted to a date for the comparison; the 1/1/1900 marker does not
             ' count as a stored record.
-            If txtPropCreated.Text > #1/1/1900# Then
+            If txtPropCreated.Text > dtInitial Then
                 itmDelete.Visible = True
                 itmCancel.Visible = True
             Else
@@ -262,7 +260,7 @@ L1:
     Public Sub PropertyInitial()
         ' Child screens are disabled only when no property is selected; with a selection they keep
         ' their current state.
-        If dtPropSelect = #1/1/1900# Then
+        If dtPropSelect = dtInitial Then
             itmScrnStands.Enabled = False
             itmScrnPlots.Enabled = False
             itmScrnTrees.Enabled = False
@@ -337,7 +335,7 @@ L1:
                 drNew = dtProperties.NewRow
                 ' 1/1/1900 is the marker for "not yet created" used throughout this form; a
                 ' Created text that is a date but not in the table is treated as a new row.
-                drNew("Created") = #1/1/1900#
+                drNew("Created") = dtInitial
                 drNew("LandOwner") = dtLOSelect
             End If
             drNew("Description") = txtPropDescription.Text
@@ -367,7 +365,7 @@ L1:
             drNew("Range") = cmbPropRange.Text
             drNew("State") = txtPropState.Text
             drNew("LandOwner") = dtLOSelect
-            drNew("Created") = #1/1/1900#
+            drNew("Created") = dtInitial
             drNew("LastUpdate") = dtNow
             drNew("Timber") = chkPropTimber.Checked
             dtProperties.Rows.Add(drNew)
@@ -409,7 +407,7 @@ L0:
         If IsDate(txtPropCreated.Text) = False Then
             MsgBox("Must select a row before it can be deleted", MsgBoxStyle.OkOnly, "Delete Notification")
             Exit Sub
-        ElseIf txtPropCreated.Text <= #1/1/1900# Then
+        ElseIf txtPropCreated.Text <= dtInitial Then
             MsgBox("Must select a row before it can be deleted", MsgBoxStyle.OkOnly, "Delete Notification")
             Exit Sub
         End If
@@ -425,7 +423,7 @@ L0:
         If Len(rtn) = 0 Then
             ' Reset to the marker first so PropertiesReset finds no row to reselect and the form
             ' returns to an empty property.
-            dtPropSelect = #1/1/1900#
+            dtPropSelect = dtInitial
             Call PropertiesReset()
             Call PropertyInitial()
         Else
@@ -491,13 +489,13 @@ L0:
     End Sub
 
     Private Sub txtPropCreated_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPropCreated.TextChanged
-        Dim l As Boolean = False
+        Dim bChanged As Boolean = False
         ' Child screens are cleared whenever the selection changes or either value is the 1/1/1900
         ' marker; dtPropSelectPrev is updated afterwards so the next change compares against this
         ' one.
-        If dtPropSelect = #1/1/1900# Or dtPropSelectPrev = #1/1/1900# Then l = True
-        If dtPropSelect <> dtPropSelectPrev Then l = True
-        If l = True Then
+        If dtPropSelect = dtInitial Or dtPropSelectPrev = dtInitial Then bChanged = True
+        If dtPropSelect <> dtPropSelectPrev Then bChanged = True
+        If bChanged = True Then
             Call StandInitial()
             Call PlotInitial()
             Call TreeInitial()
@@ -518,8 +516,8 @@ L0:
         Dim i As Integer = cmbPropStates.SelectedIndex
         ' lstPropUSA is filled in step with cmbPropStates, so index i gives the flag for the same
         ' entry; True shows the "State:" label, False "Province:".
-        Dim l As Boolean = lstPropUSA.Items(i)
-        If l = True Then
+        Dim bUSA As Boolean = lstPropUSA.Items(i)
+        If bUSA = True Then
             lblPropState.Text = "State:"
         Else
             lblPropState.Text = "Province:"

@@ -12,7 +12,7 @@ Partial Public Class frmMain
     Private Sub txtPlotCreated_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPlotCreated.TextChanged
         Dim bDo As Boolean = False
         ' A date of 1/1/1900 in either value forces the reset, and so does a change of plot date.
-        If dtPlotSelect = #1/1/1900# Or dtPlotSelectPrev = #1/1/1900# Then
+        If dtPlotSelect = dtInitial Or dtPlotSelectPrev = dtInitial Then
             bDo = True
         End If
         If dtPlotSelect <> dtPlotSelectPrev Then
@@ -70,9 +70,9 @@ Partial Public Class frmMain
         End If
         ' These are the start values for the first row. iRow = 0 makes the next TreesAddColumn
         ' create row 1.
-        iYLoc = 8
-        iTabIndex = 5
-        iRow = 0
+        iYLoc = iInitYLoc
+        iTabIndex = iInitTabIndex
+        iRow = iInitRow
     End Sub
     ' initializes and populates the Trees screen 
     Private Sub TreesReset()
@@ -90,7 +90,7 @@ Partial Public Class frmMain
         ' 1 and the index below is never negative. It selects the Insert button of that last row.
         TreesAddColumn()
 
-        pnlTrees.Controls.Item((iRow * 9) - 9).Select()
+        pnlTrees.Controls.Item((iRow * iColumns) - iColumns).Select()
 
         ' Building the rows sets bChange, so it is cleared here so that a freshly loaded plot
         ' counts as unchanged.
@@ -99,10 +99,10 @@ Partial Public Class frmMain
     ' called to add the appopriate number of columns to the Trees screen
     Private Sub TreesAddColumn()
         Dim iPrevRow As Integer
+        Dim cmbSpeciesPrev As System.Windows.Forms.ComboBox
         Dim cmbClassPrev As System.Windows.Forms.ComboBox
-        Dim cmbRemovePrev As System.Windows.Forms.ComboBox
+        Dim cmbSpeciesCurr As System.Windows.Forms.ComboBox
         Dim cmbClassCurr As System.Windows.Forms.ComboBox
-        Dim cmbRemoveCurr As System.Windows.Forms.ComboBox
 
         ' Each row is exactly nine panel controls, added in this order: Insert (offset 0), species
         ' (1), DBH (2), length (3), class (4), quantity (5), ten year (6), Remove (7) and hidden
@@ -125,24 +125,24 @@ Partial Public Class frmMain
         ' since there is no split screen for remove, so remove is default
         If iRow > 1 Then
             iPrevRow = iRow - 2 ' two because 1 is subtracted for being on the previous row and another because controls and arrays start at zero
-            ' Whatever the variable names say, offset 1 is the species combo and offset 4 is the
-            ' class combo, so a new row copies species and class from the row above. Example with
-            ' iRow = 3: the row above starts at index 9 and the new row at 18.
-            cmbClassPrev = pnlTrees.Controls.Item((iPrevRow * 9) + 1)
-            cmbRemovePrev = pnlTrees.Controls.Item((iPrevRow * 9) + 4)
+            ' Offset 1 is the species combo and offset 4 is the class combo, so a new row copies
+            ' species and class from the row above. Example with iRow = 3: the row above starts at
+            ' index 9 and the new row at 18.
+            cmbSpeciesPrev = pnlTrees.Controls.Item((iPrevRow * iColumns) + 1)
+            cmbClassPrev = pnlTrees.Controls.Item((iPrevRow * iColumns) + 4)
 
             iPrevRow = iRow - 1
-            cmbClassCurr = pnlTrees.Controls.Item((iPrevRow * 9) + 1)
-            cmbRemoveCurr = pnlTrees.Controls.Item((iPrevRow * 9) + 4)
+            cmbSpeciesCurr = pnlTrees.Controls.Item((iPrevRow * iColumns) + 1)
+            cmbClassCurr = pnlTrees.Controls.Item((iPrevRow * iColumns) + 4)
 
-            cmbClassCurr.Text = cmbClassPrev.Text
+            cmbSpeciesCurr.Text = cmbSpeciesPrev.Text
 
             ' A Split class is not copied, because the split detail in the hidden textbox belongs
             ' to its own row. The new row falls back to the first class item instead.
-            If StrComp(cmbRemovePrev.Text, "Split", vbTextCompare) = 0 Then
-                cmbRemoveCurr.SelectedIndex = 0 'no text
+            If StrComp(cmbClassPrev.Text, "Split", vbTextCompare) = 0 Then
+                cmbClassCurr.SelectedIndex = 0 'no text
             Else
-                cmbRemoveCurr.Text = cmbRemovePrev.Text
+                cmbClassCurr.Text = cmbClassPrev.Text
             End If
         End If
         bChange = True
@@ -159,7 +159,7 @@ Partial Public Class frmMain
             TreesAddColumn()
             ' TreesAddColumn has just appended this row, so this is its base index. The values it
             ' copied from the row above are overwritten here.
-            Dim ibase As Integer = (iRow * 9) - 9
+            Dim ibase As Integer = (iRow * iColumns) - iColumns
             Dim cmbSpecies As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(ibase + 1)
             Dim txtDBH As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(ibase + 2)
             Dim txtLength As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(ibase + 3)
@@ -168,7 +168,7 @@ Partial Public Class frmMain
             Dim txtTenYear As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(ibase + 6)
             Dim txtClassSplit As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(ibase + 8)
 
-            Dim iPassSearch As Integer
+            Dim iPos As Integer
 
             cmbSpecies.Text = dtTrees.Rows(i).Item("SpeciesCode")
             txtDBH.Text = dtTrees.Rows(i).Item("DBH")
@@ -178,13 +178,13 @@ Partial Public Class frmMain
             ' before the first ':' is shown, or the whole value if there is no colon. Example:
             ' "X:2;Y:3" shows Split, "X:5" shows X and "X" shows X. The full ClassID is kept in
             ' the hidden textbox in every case.
-            iPassSearch = InStr(dtTrees.Rows(i).Item("ClassID"), ";")
-            If iPassSearch > 0 Then
+            iPos = InStr(dtTrees.Rows(i).Item("ClassID"), ";")
+            If iPos > 0 Then
                 cmbClass.Text = "Split"
             Else
-                iPassSearch = InStr(dtTrees.Rows(i).Item("ClassID"), ":")
-                If iPassSearch > 0 Then
-                    cmbClass.Text = Mid(dtTrees.Rows(i).Item("ClassID"), 1, iPassSearch - 1)
+                iPos = InStr(dtTrees.Rows(i).Item("ClassID"), ":")
+                If iPos > 0 Then
+                    cmbClass.Text = Mid(dtTrees.Rows(i).Item("ClassID"), 1, iPos - 1)
                 Else
                     cmbClass.Text = dtTrees.Rows(i).Item("ClassID")
                 End If
@@ -329,7 +329,7 @@ Partial Public Class frmMain
 
         ' The handlers are attached after the default selection, so setting SelectedIndex above
         ' does not open the split dialog.
-        AddHandler cmbClass.SelectedIndexChanged, AddressOf cmbClass_SelectedIndexChange
+        AddHandler cmbClass.SelectedIndexChanged, AddressOf cmbClass_SelectedIndexChanged
         AddHandler cmbClass.Enter, AddressOf cmbClass_Enter
         AddHandler cmbClass.TextChanged, AddressOf cmbClass_TextChanged
         AddHandler cmbClass.KeyPress, AddressOf cmbClass_KeyPress
@@ -413,11 +413,11 @@ Partial Public Class frmMain
         ' first, so index + 9, the same field one row down, always exists. Example: DBH in the
         ' first row is index 2, which is row 0; with iRow = 1 a row is added and index 11 is
         ' selected.
-        iMyRow = Int(iFieldIndex / 9)
+        iMyRow = Int(iFieldIndex / iColumns)
         If (iMyRow + 1) = iRow Then
             TreesAddColumn()
         End If
-        pnlTrees.Controls.Item(iFieldIndex + 9).Select()
+        pnlTrees.Controls.Item(iFieldIndex + iColumns).Select()
     End Sub
     ' calls the generic combo box keypress method which handles the trapping the cr key to go to the next field
     Private Sub cmbClass_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles cmbClass.KeyPress
@@ -445,7 +445,7 @@ Partial Public Class frmMain
 110:    cmbWork = sender
         ' if class = "Split" bring up tree split form
 200:    If StrComp(cmbWork.Items(cmbWork.SelectedIndex), "Split", vbTextCompare) = 0 Then
-210:        iFieldIndex = Int(pnlTrees.Controls.IndexOf(cmbWork))
+210:        iFieldIndex = pnlTrees.Controls.IndexOf(cmbWork)
 
             ' The class combo sits at offset 4, so subtracting 3 reaches the species combo at
             ' offset 1. Adding 7 afterwards reaches the hidden split textbox at offset 8. Example:
@@ -498,7 +498,7 @@ NoInstance:
         Dim txtClassSplit As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iIndex)
         txtClassSplit.Text = sSplit
     End Sub
-    Private Sub cmbClass_SelectedIndexChange(sender As Object, e As System.EventArgs) Handles cmbClass.SelectedIndexChanged
+    Private Sub cmbClass_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cmbClass.SelectedIndexChanged
         bChange = True
         LoadTreeClassSplit(sender)
     End Sub
@@ -571,7 +571,7 @@ NoInstance:
         Dim btnInsertClicked As System.Windows.Forms.Button
         btnInsertClicked = sender
 
-        iMyRow = Int(pnlTrees.Controls.IndexOf(btnInsertClicked) / 9)
+        iMyRow = Int(pnlTrees.Controls.IndexOf(btnInsertClicked) / iColumns)
         ' IndexOf gives -1 for a control not in the panel, and Int(-1 / 9) is -1, so that case
         ' exits before any row is touched.
         If iMyRow < 0 Then
@@ -584,7 +584,7 @@ NoInstance:
         ' A copied Split class must not open the split dialog, so the populate flag is set meanwhile.
         bTreePopulate = True
         For iIndex = iRow - 1 To iMyRow + 1 Step -1
-            iPlace = (iIndex - 1) * 9
+            iPlace = (iIndex - 1) * iColumns
             Dim cmbSpeciesFrom As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(iPlace + 1)
             Dim txtTreeDBHFrom As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 2)
             Dim txtTreeLengthFrom As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 3)
@@ -593,7 +593,7 @@ NoInstance:
             Dim txtTenYearFrom As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 6)
             Dim txtClassSplitFrom As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 8)
 
-            iPlace = iIndex * 9
+            iPlace = iIndex * iColumns
             Dim cmbSpeciesTo As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(iPlace + 1)
             Dim txtTreeDBHTo As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 2)
             Dim txtTreeLengthTo As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 3)
@@ -615,7 +615,7 @@ NoInstance:
         ' The clicked row keeps its species and class, but its measurements are cleared and
         ' quantity goes back to 1. A Split class is reset to the first item because its split text
         ' is cleared below.
-        iPlace = iMyRow * 9
+        iPlace = iMyRow * iColumns
         Dim txtTreeDBH As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 2)
         Dim txtTreeLength As System.Windows.Forms.TextBox = pnlTrees.Controls.Item(iPlace + 3)
         Dim cmbClass As System.Windows.Forms.ComboBox = pnlTrees.Controls.Item(iPlace + 4)

@@ -14,7 +14,7 @@ Partial Public Class frmMain
         ' of the clicked button. For example, index 20 gives Int(20/9) = 2, the third row. IndexOf
         ' returns -1 when the button is not found, and Int(-1/9) floors to -1, which the check
         ' below catches.
-        iRowToRemove = Int(iRowToRemove / 9)
+        iRowToRemove = Int(iRowToRemove / iColumns)
         If iRowToRemove < 0 Then
             Exit Sub
         End If
@@ -25,7 +25,7 @@ Partial Public Class frmMain
         bTreePopulate = True
         For iRowCtr1 As Integer = iRowToRemove + 1 To iRow - 1
             iSubRowMain = iRowCtr1 - 1
-            iSubRowMain = iSubRowMain * 9
+            iSubRowMain = iSubRowMain * iColumns
             cmbSpecMain = CType(pnlTrees.Controls(iSubRowMain + 1), ComboBox)
             txtDBHMain = CType(pnlTrees.Controls(iSubRowMain + 2), TextBox)
             txtLengthMain = CType(pnlTrees.Controls(iSubRowMain + 3), TextBox)
@@ -33,7 +33,7 @@ Partial Public Class frmMain
             txtQuantityMain = CType(pnlTrees.Controls(iSubRowMain + 5), TextBox)
             txtTenYearMain = CType(pnlTrees.Controls(iSubRowMain + 6), TextBox)
             txtSplitMain = CType(pnlTrees.Controls(iSubRowMain + 8), TextBox)
-            iSubRowSub = iRowCtr1 * 9
+            iSubRowSub = iRowCtr1 * iColumns
             cmbSpecSub = CType(pnlTrees.Controls(iSubRowSub + 1), ComboBox)
             txtDBHSub = CType(pnlTrees.Controls(iSubRowSub + 2), TextBox)
             txtLengthSub = CType(pnlTrees.Controls(iSubRowSub + 3), TextBox)
@@ -53,7 +53,7 @@ Partial Public Class frmMain
         bTreePopulate = False
 
         iRow = iRow - 1
-        iSubRowMain = iRow * 9
+        iSubRowMain = iRow * iColumns
         ' Controls are removed from the highest offset down, so earlier removals never shift the
         ' indexes still to be removed.
         pnlTrees.Controls.Remove(pnlTrees.Controls(iSubRowMain + 8))
@@ -82,7 +82,7 @@ Partial Public Class frmMain
         Dim cmbSpecMain, cmbClassMain As ComboBox
         Dim txtDBHMain, txtLengthMain, txtQuantityMain, txtTenYearMain, txtSplitMain As TextBox
         Dim iSubRowMain As Integer
-        Dim dtNewTrees As DataRow
+        Dim drNewTree As DataRow
 
         TreesSaveRtn = False
 
@@ -93,7 +93,7 @@ Partial Public Class frmMain
 
         bError = False
         For iRowCtr = 0 To iRow - 1
-            iSubRowMain = iRowCtr * 9
+            iSubRowMain = iRowCtr * iColumns
             cmbSpecMain = CType(pnlTrees.Controls(iSubRowMain + 1), ComboBox)
             txtDBHMain = CType(pnlTrees.Controls(iSubRowMain + 2), TextBox)
             txtLengthMain = CType(pnlTrees.Controls(iSubRowMain + 3), TextBox)
@@ -119,26 +119,26 @@ Partial Public Class frmMain
                     bError = True
                     Exit For
                 End If
-                dtNewTrees = dtTrees.NewRow
-                dtNewTrees.Item("SpeciesCode") = cmbSpecMain.Text
+                drNewTree = dtTrees.NewRow
+                drNewTree.Item("SpeciesCode") = cmbSpecMain.Text
                 ' IsNumeric accepts decimals but CInt rounds them to even, so 12.5 is stored as 12
                 ' and 13.5 as 14.
-                dtNewTrees.Item("DBH") = CInt(txtDBHMain.Text)
-                dtNewTrees.Item("Length") = CInt(txtLengthMain.Text)
-                dtNewTrees.Item("Quantity") = CInt(txtQuantityMain.Text)
+                drNewTree.Item("DBH") = CInt(txtDBHMain.Text)
+                drNewTree.Item("Length") = CInt(txtLengthMain.Text)
+                drNewTree.Item("Quantity") = CInt(txtQuantityMain.Text)
                 ' For the Split class, the text from the split box is stored as ClassID instead of
                 ' the word "Split".
                 If StrComp(cmbClassMain.Text, "Split", CompareMethod.Text) = 0 Then
-                    dtNewTrees.Item("ClassID") = txtSplitMain.Text
+                    drNewTree.Item("ClassID") = txtSplitMain.Text
                 Else
-                    dtNewTrees.Item("ClassID") = cmbClassMain.Text
+                    drNewTree.Item("ClassID") = cmbClassMain.Text
                 End If
                 If IsNumeric(txtTenYearMain.Text) Then
-                    dtNewTrees.Item("TenYear") = CDec(txtTenYearMain.Text)
+                    drNewTree.Item("TenYear") = CDec(txtTenYearMain.Text)
                 Else
-                    dtNewTrees.Item("TenYear") = ""
+                    drNewTree.Item("TenYear") = ""
                 End If
-                dtTrees.Rows.Add(dtNewTrees)
+                dtTrees.Rows.Add(drNewTree)
             End If
         Next iRowCtr
         If bError Then
@@ -204,7 +204,7 @@ Partial Public Class frmMain
         ' moves on without saving, and a failed save cancels the move.
         If bChange <> 0 Then
             iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iResponse = 6 Then
+            If iResponse = vbYes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
@@ -241,7 +241,7 @@ Partial Public Class frmMain
 
         If bChange <> 0 Then
             iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iResponse = 6 Then
+            If iResponse = vbYes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
@@ -277,7 +277,7 @@ Partial Public Class frmMain
 
         If bChange <> 0 Then
             iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iResponse = 6 Then
+            If iResponse = vbYes Then
                 If Not TreesSaveRtn() Then
                     MsgBox("Error during save", MsgBoxStyle.Critical, "Change Notification")
                     Exit Sub
@@ -291,7 +291,7 @@ Partial Public Class frmMain
         drPlot = dtPlots.NewRow
         ' Created is given a fixed placeholder here. The table is re-read after the save, so the
         ' selection below uses the stored values.
-        drPlot.Item("Created") = New DateTime(1900, 1, 1)
+        drPlot.Item("Created") = dtInitial
         drPlot.Item("Stand") = dtStandSelect
         drPlot.Item("Notes") = sNotes
         drPlot.Item("LastUpdate") = Now
@@ -402,14 +402,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnWebsite_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnWebsite.Click
-        Dim frmBrowser As System.Windows.Forms.WebBrowser
+        Dim oBrowser As System.Windows.Forms.WebBrowser
 
-        frmBrowser = New WebBrowser
+        oBrowser = New WebBrowser
         ' Passing True opens the site in a new browser window. This WebBrowser is never added to a
         ' form, so it is disposed once it has passed the address on.
-        frmBrowser.Navigate("http://www.vendorsite.example", True)
-        frmBrowser.Show()
-        frmBrowser.Dispose()
+        oBrowser.Navigate("http://www.vendorsite.example", True)
+        oBrowser.Show()
+        oBrowser.Dispose()
     End Sub
 
     ''' <summary>
