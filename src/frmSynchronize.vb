@@ -89,10 +89,10 @@ Public Class frmSynchronize
             If bLoop = True Then
                 bLoop = False
             Else
-                Dim X As String
-                X = "Folder did not contain functioning ForestStats" & ControlChars.CrLf & ControlChars.CrLf & "system of the same version." & ControlChars.CrLf & ControlChars.CrLf & "If it is valid, it must have its Surveyor's " & ControlChars.CrLf & "information setup.  Please execute the program " & ControlChars.CrLf & "on the remote system to setup the surveyor." & ControlChars.CrLf & ControlChars.CrLf & "Do you wish to select another remote system?"
+                Dim sPrompt As String
+                sPrompt = "Folder did not contain functioning ForestStats" & ControlChars.CrLf & ControlChars.CrLf & "system of the same version." & ControlChars.CrLf & ControlChars.CrLf & "If it is valid, it must have its Surveyor's " & ControlChars.CrLf & "information setup.  Please execute the program " & ControlChars.CrLf & "on the remote system to setup the surveyor." & ControlChars.CrLf & ControlChars.CrLf & "Do you wish to select another remote system?"
 
-                Select Case MsgBox(X, MsgBoxStyle.YesNo, "Remote ForestStats System")
+                Select Case MsgBox(sPrompt, MsgBoxStyle.YesNo, "Remote ForestStats System")
                     Case MsgBoxResult.No
                         Exit Do
                 End Select
@@ -138,13 +138,13 @@ Err_Handler:
 
         '*** check folder name for validity 
         Dim sFileName As String
-        Dim X As String = txtLocation.Text
-        iSlash = InStrRev(X, "/")
+        Dim sFolderName As String = txtLocation.Text
+        iSlash = InStrRev(sFolderName, "/")
         If iSlash = 0 Then
-            iSlash = InStrRev(X, "\")
+            iSlash = InStrRev(sFolderName, "\")
         End If
         If iSlash > 0 Then
-            X = Mid(X, iSlash + 1)
+            sFolderName = Mid(sFolderName, iSlash + 1)
         End If
         '*** check ForestStats.db in folder for existence
         sFileName = txtLocation.Text & "\ForestStats.db"

@@ -44,9 +44,9 @@ Public Class frmTreeClassSplit
         Dim iMax As Integer
         Dim lX As Integer
         Dim sTtl As String
-        Dim bdic As SortedList = New SortedList
-        bdic = oIO.TreeClassesTimberList
-        iClasses = bdic.Count
+        Dim slTimber As SortedList = New SortedList
+        slTimber = oIO.TreeClassesTimberList
+        iClasses = slTimber.Count
 
         Dim dt As New DataTable
         dt = (oIO.TreeClassesRead)

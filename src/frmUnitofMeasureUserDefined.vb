@@ -201,7 +201,7 @@ Public Class frmUnitofMeasureUserDefined
             lblTemp = DirectCast(Me.Controls.Item(i + 5), Label)
             If cmbVolume.SelectedIndex = 0 Then
                 ' Standing-tree columns step by half a log, value (i + 1) / 2, so column 4 is 2.5.
-                ' This must match iLength in the save routine.
+                ' This must match dLength in the save routine.
                 Select Case i
                     Case 1
                         lblTemp.Text = "1"
@@ -340,11 +340,11 @@ Public Class frmUnitofMeasureUserDefined
 
     Private Sub itmClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles itmClose.Click
 
-        Dim iCtr As Integer
+        Dim iResponse As Integer
 
         If bChange Then
-            iCtr = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            If iCtr = MsgBoxResult.Yes Then
+            iResponse = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
+            If iResponse = MsgBoxResult.Yes Then
                 ' The display row is saved first. If it fails, volumes are not saved and the form
                 ' stays open. Answering No closes without saving.
                 If UnitOfMeasureUserDefinedDisplaySaveRtn() Then
@@ -374,7 +374,7 @@ Public Class frmUnitofMeasureUserDefined
         Dim txtTemp As TextBox
         Dim i, r, j, n As Integer
         Dim v, iStandingTree, iValue As Integer
-        Dim iLength As Decimal
+        Dim dLength As Decimal
         Dim strSave As String
         Dim bSave As Boolean
         Dim drUnitOfMeasureUserDefined As DataRow
@@ -424,46 +424,46 @@ Public Class frmUnitofMeasureUserDefined
                         iValue = iTrees(n)
                         Select Case i
                             Case 1
-                                iLength = 1
+                                dLength = 1
                             Case 2
-                                iLength = 1.5
+                                dLength = 1.5
                             Case 3
-                                iLength = 2
+                                dLength = 2
                             Case 4
-                                iLength = 2.5
+                                dLength = 2.5
                             Case 5
-                                iLength = 3
+                                dLength = 3
                             Case 6
-                                iLength = 3.5
+                                dLength = 3.5
                             Case 7
-                                iLength = 4
+                                dLength = 4
                             Case 8
-                                iLength = 4.5
+                                dLength = 4.5
                             Case 9
-                                iLength = 5
+                                dLength = 5
                             Case 10
-                                iLength = 5.5
+                                dLength = 5.5
                             Case 11
-                                iLength = 6
+                                dLength = 6
                             Case 12
-                                iLength = 6.5
+                                dLength = 6.5
                             Case 13
-                                iLength = 7
+                                dLength = 7
                             Case 14
-                                iLength = 7.5
+                                dLength = 7.5
                             Case 15
-                                iLength = 8
+                                dLength = 8
                         End Select
                     Else
                         iValue = iLogs(n)
-                        ' Log lengths run from 6 to 20 ft. iLength is Decimal so the tree branch
+                        ' Log lengths run from 6 to 20 ft. dLength is Decimal so the tree branch
                         ' can hold half values.
-                        iLength = i + 5
+                        dLength = i + 5
                     End If
                     drUnitOfMeasureUserDefined = dtUnitOfMeasureUserDefined.NewRow
                     drUnitOfMeasureUserDefined.Item("StandingTree") = iStandingTree
                     drUnitOfMeasureUserDefined.Item("DBH") = j
-                    drUnitOfMeasureUserDefined.Item("Length") = iLength
+                    drUnitOfMeasureUserDefined.Item("Length") = dLength
                     drUnitOfMeasureUserDefined.Item("Volume") = iValue
                     dtUnitOfMeasureUserDefined.Rows.Add(drUnitOfMeasureUserDefined)
                     n = n + 1
