@@ -68,8 +68,7 @@ Public Class frmTreeClassSplit
                 lblClass.Left = 24
                 lblClass.Top = ((iClass - 1) * 48) + 24
                 lblClass.ForeColor = Color.White
-                Dim drgfont As New Font(lblClass.Font, FontStyle.Bold)
-                lblClass.Font = drgfont
+                lblClass.Font = New Font(lblClass.Font, FontStyle.Bold)
                 ' The label and combo for class n must sit at Controls indexes 2n and 2n+1. Reset,
                 ' CalcTotals and SaveRtn find them by those indexes, so adding any control ahead
                 ' of them breaks every lookup.
@@ -106,8 +105,7 @@ Public Class frmTreeClassSplit
         lblTotal.Left = 24
         lblTotal.Top = ((iClass - 1) * 48) + 24
         lblTotal.ForeColor = Color.White
-        Dim drgfonttwo As New Font(lblTotal.Font, FontStyle.Bold)
-        lblTotal.Font = drgfonttwo
+        lblTotal.Font = New Font(lblTotal.Font, FontStyle.Bold)
         Me.Controls.Add(lblTotal)
 
         lblTotalClass = New System.Windows.Forms.Label
@@ -117,8 +115,7 @@ Public Class frmTreeClassSplit
         lblTotalClass.Left = 368
         lblTotalClass.Top = ((iClass - 1) * 48) + 24
         lblTotalClass.ForeColor = Color.White
-        Dim drgfontthree As New Font(lblTotalClass.Font, FontStyle.Bold)
-        lblTotalClass.Font = drgfontthree
+        lblTotalClass.Font = New Font(lblTotalClass.Font, FontStyle.Bold)
         Me.Controls.Add(lblTotalClass)
     End Sub
 
