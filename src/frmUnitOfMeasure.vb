@@ -119,9 +119,8 @@ Public Class frmUnitOfMeasure
         Dim iAns As Integer
         If bChange Then
             iAns = MsgBox("Changes have been made.  Do you wish to save them before continuing?", MsgBoxStyle.YesNo, "Change Notification")
-            ' 6 is the Yes answer. SaveRtn closes the form once the save succeeds; a failed save
-            ' keeps it open.
-            If iAns = 6 Then
+            ' SaveRtn closes the form once the save succeeds; a failed save keeps it open.
+            If iAns = MsgBoxResult.Yes Then
                 Call SaveRtn()
                 Exit Sub
             End If
