@@ -213,7 +213,6 @@ Public Class frmSurveyor
         drSurveyor("ID") = iID
 
         drSurveyor("LastName") = txtLastName.Text
-        drSurveyor("LastName") = txtLastName.Text
         drSurveyor("FirstName") = txtFirstName.Text
 
         drSurveyor("AddressLine1") = txtAddr1.Text
