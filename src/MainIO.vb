@@ -91,7 +91,7 @@ Partial Public Class MainIO
     End Sub
 
 
-    Public Function EstablishRemoteConnection(sMDB As String) As Boolean
+    Public Function EstablishRemoteConnection(sLocation As String) As Boolean
 
         Dim bReturnValue As Boolean
 
@@ -102,7 +102,7 @@ Partial Public Class MainIO
 
             'make the connection
             Try
-                oRemoteConn.ConnectionString = sRemoteConnect & sMDB
+                oRemoteConn.ConnectionString = sRemoteConnect & sLocation
                 oRemoteConn.Open()
                 bReturnValue = True
             Catch ex As Exception

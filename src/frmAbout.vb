@@ -17,10 +17,10 @@ Public Class frmAbout
 #End Region
 
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim oDta As New MainIO
+        Dim oIO As New MainIO
         Dim dt As New DataTable
         Dim dtRow As DataRow
-        dt = oDta.VersionRead()
+        dt = oIO.VersionRead()
         ' Needs at least one row from VersionRead; an empty table makes Rows.Item(0) throw during
         ' Load.
         dtRow = dt.Rows.Item(0)

@@ -4,7 +4,6 @@ Imports System.Data.SqlClient
 Imports System.Data.SQLite
 Imports System.Data
 Imports System.Windows.Forms
-Imports CrystalReports
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.CrystalReports.Engine
