@@ -338,16 +338,16 @@ PROC_ERR:
         oTSpec = SpeciesRead()
 
         '   Get Class
-130:    Dim oTClss As New DataTable
-        oTClss = TreeClassesRead()
+130:    Dim oTClasses As New DataTable
+        oTClasses = TreeClassesRead()
 
         '   Get Prism
-        Dim oTPrsm As New DataTable
-        oTPrsm = PrismsRead()
+        Dim oTPrisms As New DataTable
+        oTPrisms = PrismsRead()
 
         '   Slopes
-140:    Dim oTSlps As New DataTable
-        oTSlps = SlopesRead()
+140:    Dim oTSlopes As New DataTable
+        oTSlopes = SlopesRead()
 
         Dim oTProps As New DataTable
         Dim oTProp As New DataTable
@@ -369,7 +369,7 @@ PROC_ERR:
                     '   read Plot info
                     oTPlots = PlotsRead(oRowStand("Created"))
                     ' ==========================================
-                    oRowsArr = (oTSlps.Select("Slope = " & oRowStand("Slope")))
+                    oRowsArr = (oTSlopes.Select("Slope = " & oRowStand("Slope")))
                     ' A stand slope with no match in the slope table uses factor 1, so the radius
                     ' stays unscaled.
                     If oRowsArr.Length = 0 Then
@@ -381,7 +381,7 @@ PROC_ERR:
                     End If
                     ' ===== Plot Area ==============
                     '   Default Values. Prism Radius * pi / 10
-230:                oRowsArr = (oTPrsm.Select("PrismFactor = " & oRowStand("PrismFactor")))
+230:                oRowsArr = (oTPrisms.Select("PrismFactor = " & oRowStand("PrismFactor")))
                     If oRowsArr.Length = 0 Then
                         ' PrismRadius is multiplied with PI so 2.75 refer to PI and 10 to PrismFactor
                         iPrismFC = 10
@@ -453,14 +453,14 @@ PROC_ERR:
 
 280:                        If oRowProp("Timber") Then
                                 If Not VolumeCalcTimber(oRowTree("DBH"), oRowTree("Length"), oRowTree("ClassID"), iFC, iTaperFactor, _
-                                            oRowTree("Created"), oRowTree("TreeID"), oTClss) Then
+                                            oRowTree("Created"), oRowTree("TreeID"), oTClasses) Then
                                     ' Rows already saved stay in the tables when this stops. The
                                     ' next run deletes them first.
                                     MsgBox("Error during the volume calculation of timber", MsgBoxStyle.Critical, "Error Creating Report")
                                     Return False
                                 End If
                             Else
-                                oRowsArr = (oTClss.Select("ClassID = '" & oRowTree("ClassID") & "'"))
+                                oRowsArr = (oTClasses.Select("ClassID = '" & oRowTree("ClassID") & "'"))
                                 If oRowsArr.Length = 0 Then
                                     ' A class missing from the table gives factor 1, the same as a
                                     ' DeductionPercentage of 100. For example, 15 gives 0.15.

@@ -18,7 +18,7 @@ Partial Class frmUnitOfMeasure
 
     Friend WithEvents chkMetric As System.Windows.Forms.CheckBox
     Friend WithEvents lblMetric As System.Windows.Forms.Label
-    Friend WithEvents drpForumla As System.Windows.Forms.Label
+    Friend WithEvents lblFormula As System.Windows.Forms.Label
     Friend WithEvents lstFormula As System.Windows.Forms.ListBox
     Friend WithEvents mnuUnitOfMeasure As System.Windows.Forms.MainMenu
     Friend WithEvents itmSave As System.Windows.Forms.MenuItem
@@ -33,7 +33,7 @@ Partial Class frmUnitOfMeasure
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmUnitOfMeasure))
         Me.chkMetric = New System.Windows.Forms.CheckBox
         Me.lblMetric = New System.Windows.Forms.Label
-        Me.drpForumla = New System.Windows.Forms.Label
+        Me.lblFormula = New System.Windows.Forms.Label
         Me.lstFormula = New System.Windows.Forms.ListBox
         Me.mnuUnitOfMeasure = New System.Windows.Forms.MainMenu
         Me.itmSave = New System.Windows.Forms.MenuItem
@@ -61,14 +61,14 @@ Partial Class frmUnitOfMeasure
         Me.lblMetric.Text = "Metric"
         Me.lblMetric.Visible = False
         '
-        'drpForumla
+        'lblFormula
         '
-        Me.drpForumla.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.drpForumla.Location = New System.Drawing.Point(32, 16)
-        Me.drpForumla.Name = "drpForumla"
-        Me.drpForumla.Size = New System.Drawing.Size(56, 16)
-        Me.drpForumla.TabIndex = 18
-        Me.drpForumla.Text = "Formula:"
+        Me.lblFormula.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblFormula.Location = New System.Drawing.Point(32, 16)
+        Me.lblFormula.Name = "lblFormula"
+        Me.lblFormula.Size = New System.Drawing.Size(56, 16)
+        Me.lblFormula.TabIndex = 18
+        Me.lblFormula.Text = "Formula:"
         '
         'lstFormula
         '
@@ -113,7 +113,7 @@ Partial Class frmUnitOfMeasure
         Me.ClientSize = New System.Drawing.Size(408, 129)
         Me.Controls.Add(Me.btnUserDefined)
         Me.Controls.Add(Me.lstFormula)
-        Me.Controls.Add(Me.drpForumla)
+        Me.Controls.Add(Me.lblFormula)
         Me.Controls.Add(Me.lblMetric)
         Me.Controls.Add(Me.chkMetric)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
