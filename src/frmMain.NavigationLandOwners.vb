@@ -216,16 +216,19 @@ Partial Public Class frmMain
         itmReset.Visible = True
         grdLandOwners.ReadOnly = True
         dtLandOwners = oIO.LandOwnersRead
+        ' The grid highlight is dropped first, while its row is still in the grid.
+        If grdLandOwners.VisibleRowCount > 0 Then
+            iRow = grdLandOwners.CurrentRowIndex
+            grdLandOwners.UnSelect(iRow)
+        End If
         grdLandOwners.DataSource = dtLandOwners
         LandOwnersSetGrid()
         Call LandOwnerInitial()
         If dtLandOwners.Rows.Count = 0 Then
             grdLandOwners.Visible = False
         Else
-            ' The grid highlight is dropped first. The stored selection is then found again by
-            ' Created among all its rows, in view or not, and reloaded.
-            iRow = grdLandOwners.CurrentRowIndex
-            grdLandOwners.UnSelect(iRow)
+            ' The stored selection is found again by Created among all its rows, in view or not, and
+            ' reloaded.
             If IsDate(dtLOSelect) Then
                 For iCntr = 0 To dtLandOwners.Rows.Count - 1
                     If dtLOSelect = grdLandOwners.Item(iCntr, 8) Then

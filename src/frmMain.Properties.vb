@@ -71,6 +71,11 @@ Partial Public Class frmMain
         ' Set the grid as read only and populate with all values associated with the selected Land Owner
         grdProperties.ReadOnly = True
         dtProperties = oIO.PropertiesRead(dtLOSelect)
+        ' The grid highlight is dropped first, while its row is still in the grid.
+        If grdProperties.VisibleRowCount > 0 Then
+            Dim FormerRow As Integer = grdProperties.CurrentRowIndex
+            grdProperties.UnSelect(FormerRow)
+        End If
         grdProperties.DataSource = dtProperties
 
         'Set the formatting for the grid
@@ -83,8 +88,6 @@ Partial Public Class frmMain
         If dtProperties.Rows.Count = 0 Then
             grdProperties.Visible = False
         Else
-            Dim FormerRow As Integer = grdProperties.CurrentRowIndex
-            grdProperties.UnSelect(FormerRow)
             If IsDate(dtPropSelect) Then
                 For i As Integer = 0 To dtProperties.Rows.Count - 1
                     ' Column 7 holds the hidden Created value, used as the row key; every row is
@@ -671,6 +674,11 @@ L0:
         ' Set the grid as read only and populate with all values associated with the selected Property
         grdStands.ReadOnly = True
         dtStands = oIO.StandsRead(dtPropSelect)
+        ' The grid highlight is dropped first, while its row is still in the grid.
+        If grdStands.VisibleRowCount > 0 Then
+            Dim FormerRow As Integer = grdStands.CurrentRowIndex
+            grdStands.UnSelect(FormerRow)
+        End If
         grdStands.DataSource = dtStands
         Call StandsSetGrid()
 
@@ -681,8 +689,6 @@ L0:
             Call StandInitial()
             grdStands.Visible = False
         Else
-            Dim FormerRow As Integer = grdStands.CurrentRowIndex
-            grdStands.UnSelect(FormerRow)
             If IsDate(dtStandSelect) Then
                 For i As Integer = 0 To dtStands.Rows.Count - 1
                     If dtStandSelect = grdStands.Item(i, 7) Then

@@ -578,6 +578,15 @@ StandSaveErr:
         'Reads records
         dtPlots = oIO.PlotsRead(dtStandSelect)
 
+        'Resets the grid so no field is highlighted, while its row is still in the grid
+        If grdPlots.VisibleRowCount > 0 Then
+            Dim intRowSel As Integer
+
+            intRowSel = grdPlots.CurrentRowIndex
+
+            grdPlots.UnSelect(intRowSel)
+        End If
+
         'Populates the grid
         grdPlots.DataSource = dtPlots
 
@@ -589,13 +598,6 @@ StandSaveErr:
             PlotInitial()
             grdPlots.Visible = False
         Else
-            Dim intRowSel As Integer
-
-            intRowSel = grdPlots.CurrentRowIndex
-
-            'Resets the grid so no field is highlighted
-            grdPlots.UnSelect(intRowSel)
-
             If IsDate(dtPlotSelect) Then
                 'Visually selects the row in the grid and updates fields based on selected plot
                 For intRow As Integer = 0 To dtPlots.Rows.Count - 1

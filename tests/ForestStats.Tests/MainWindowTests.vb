@@ -55,6 +55,28 @@ Public Class MainWindowTests
         Assert.True(frmWindow.itmDelete.Visible)
     End Sub
 
+    ''' <summary>
+    ''' Delete after Yes on the owner in the grid's last row, then a click on a remaining owner. The
+    ''' owners are not saved through the window, whose first save into an empty grid locks its
+    ''' current row under Mono.
+    ''' </summary>
+    <Fact>
+    Public Sub AClickAfterTheLastRowsOwnerIsDeletedSelectsARemainingOwner()
+        SaveInventory(oIO, False)
+        SaveInventory(oIO, False)
+        frmWindow.tabMain.SelectedIndex = 1
+        frmWindow.grdLandOwners.CurrentRowIndex = 1
+        Assert.Equal("", oIO.LandOwnersDelete(GetField("dtLOSelect")))
+        SetField("dtLOSelect", #1/1/1900#)
+        CallPrivate(frmWindow, "LandOwnersReset")
+
+        CallPrivate(frmWindow.grdLandOwners, "ResetSelection")
+        CallPrivate(frmWindow, "grdLandOwners_Click", frmWindow.grdLandOwners, EventArgs.Empty)
+
+        Assert.True(frmWindow.grdLandOwners.IsSelected(0))
+        Assert.Equal(Scalar("select Created from LandOwners"), frmWindow.txtLOCreated.Text)
+    End Sub
+
     <Fact>
     Public Sub InsertAndRemoveMoveOneRowAndTheTypedTreeIsSaved()
         OpenTreesTab(False)
