@@ -216,10 +216,11 @@ Partial Public Class frmMain
         itmReset.Visible = True
         grdLandOwners.ReadOnly = True
         dtLandOwners = oIO.LandOwnersRead
-        ' The grid highlight is dropped first, while its row is still in the grid.
+        ' Every grid highlight is dropped first, while its row is still in the grid.
         If grdLandOwners.VisibleRowCount > 0 Then
-            iRow = grdLandOwners.CurrentRowIndex
-            grdLandOwners.UnSelect(iRow)
+            For iRow = 0 To grdLandOwners.BindingContext(grdLandOwners.DataSource).Count - 1
+                grdLandOwners.UnSelect(iRow)
+            Next
         End If
         grdLandOwners.DataSource = dtLandOwners
         LandOwnersSetGrid()

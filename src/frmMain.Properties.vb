@@ -71,10 +71,11 @@ Partial Public Class frmMain
         ' Set the grid as read only and populate with all values associated with the selected Land Owner
         grdProperties.ReadOnly = True
         dtProperties = oIO.PropertiesRead(dtLOSelect)
-        ' The grid highlight is dropped first, while its row is still in the grid.
+        ' Every grid highlight is dropped first, while its row is still in the grid.
         If grdProperties.VisibleRowCount > 0 Then
-            Dim FormerRow As Integer = grdProperties.CurrentRowIndex
-            grdProperties.UnSelect(FormerRow)
+            For FormerRow As Integer = 0 To grdProperties.BindingContext(grdProperties.DataSource).Count - 1
+                grdProperties.UnSelect(FormerRow)
+            Next
         End If
         grdProperties.DataSource = dtProperties
 
@@ -674,10 +675,11 @@ L0:
         ' Set the grid as read only and populate with all values associated with the selected Property
         grdStands.ReadOnly = True
         dtStands = oIO.StandsRead(dtPropSelect)
-        ' The grid highlight is dropped first, while its row is still in the grid.
+        ' Every grid highlight is dropped first, while its row is still in the grid.
         If grdStands.VisibleRowCount > 0 Then
-            Dim FormerRow As Integer = grdStands.CurrentRowIndex
-            grdStands.UnSelect(FormerRow)
+            For FormerRow As Integer = 0 To grdStands.BindingContext(grdStands.DataSource).Count - 1
+                grdStands.UnSelect(FormerRow)
+            Next
         End If
         grdStands.DataSource = dtStands
         Call StandsSetGrid()

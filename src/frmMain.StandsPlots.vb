@@ -578,13 +578,11 @@ StandSaveErr:
         'Reads records
         dtPlots = oIO.PlotsRead(dtStandSelect)
 
-        'Resets the grid so no field is highlighted, while its row is still in the grid
+        'Resets the grid so no field is highlighted, while its rows are still in the grid
         If grdPlots.VisibleRowCount > 0 Then
-            Dim intRowSel As Integer
-
-            intRowSel = grdPlots.CurrentRowIndex
-
-            grdPlots.UnSelect(intRowSel)
+            For intRowSel As Integer = 0 To grdPlots.BindingContext(grdPlots.DataSource).Count - 1
+                grdPlots.UnSelect(intRowSel)
+            Next
         End If
 
         'Populates the grid

@@ -57,15 +57,23 @@ Public Class MainWindowTests
 
     ''' <summary>
     ''' Delete after Yes on the owner in the grid's last row, then a click on a remaining owner. The
-    ''' owners are not saved through the window, whose first save into an empty grid locks its
-    ''' current row under Mono.
+    ''' owners are saved through the window into an empty grid, whose current row then stays on the
+    ''' first under Mono while the saved last row is highlighted.
     ''' </summary>
     <Fact>
     Public Sub AClickAfterTheLastRowsOwnerIsDeletedSelectsARemainingOwner()
-        SaveInventory(oIO, False)
-        SaveInventory(oIO, False)
         frmWindow.tabMain.SelectedIndex = 1
-        frmWindow.grdLandOwners.CurrentRowIndex = 1
+        For Each sName As String In New String() {"Ann Birch", "Ben Oak"}
+            Threading.Thread.Sleep(1000 - Now.Millisecond)
+            frmWindow.itmCancel.PerformClick()
+            frmWindow.txtLOName.Text = sName
+            frmWindow.txtLOAddr1.Text = "1 Mill Road"
+            frmWindow.txtLOCity.Text = "Salem"
+            frmWindow.cmbLOStates.SelectedItem = "IN"
+            frmWindow.txtLOPostalCode.Text = "47167"
+            frmWindow.txtLOPhone.Text = "5550100"
+            frmWindow.itmSave.PerformClick()
+        Next
         Assert.Equal("", oIO.LandOwnersDelete(GetField("dtLOSelect")))
         SetField("dtLOSelect", #1/1/1900#)
         CallPrivate(frmWindow, "LandOwnersReset")
