@@ -37,17 +37,21 @@ Public Class MainWindowTests
         Return frmWindow.pnlTrees.Controls
     End Function
 
-    <Fact>
-    Public Sub SaveOnTheLandOwnersTabStoresTheOwnerAndSelectsIt()
-        frmWindow.tabMain.SelectedIndex = 1
-        frmWindow.txtLOName.Text = "Ann Birch"
+    Private Sub SaveOwnerOnTheLandOwnersTab(sName As String)
+        frmWindow.txtLOName.Text = sName
         frmWindow.txtLOAddr1.Text = "1 Mill Road"
         frmWindow.txtLOCity.Text = "Salem"
         frmWindow.cmbLOStates.SelectedItem = "IN"
         frmWindow.txtLOPostalCode.Text = "47167"
         frmWindow.txtLOPhone.Text = "5550100"
-
         frmWindow.itmSave.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub SaveOnTheLandOwnersTabStoresTheOwnerAndSelectsIt()
+        frmWindow.tabMain.SelectedIndex = 1
+
+        SaveOwnerOnTheLandOwnersTab("Ann Birch")
 
         Assert.Equal("Ann Birch", oIO.LandOwnersRead().Rows(0)("Name"))
         Assert.Equal(Scalar("select Created from LandOwners"), frmWindow.txtLOCreated.Text)
@@ -66,13 +70,7 @@ Public Class MainWindowTests
         For Each sName As String In New String() {"Ann Birch", "Ben Oak"}
             Threading.Thread.Sleep(1000 - Now.Millisecond)
             frmWindow.itmCancel.PerformClick()
-            frmWindow.txtLOName.Text = sName
-            frmWindow.txtLOAddr1.Text = "1 Mill Road"
-            frmWindow.txtLOCity.Text = "Salem"
-            frmWindow.cmbLOStates.SelectedItem = "IN"
-            frmWindow.txtLOPostalCode.Text = "47167"
-            frmWindow.txtLOPhone.Text = "5550100"
-            frmWindow.itmSave.PerformClick()
+            SaveOwnerOnTheLandOwnersTab(sName)
         Next
         Assert.Equal("", oIO.LandOwnersDelete(GetField("dtLOSelect")))
         SetField("dtLOSelect", #1/1/1900#)
